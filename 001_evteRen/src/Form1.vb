@@ -166,6 +166,11 @@ Public Class Form1
                 Catch ex As Exception
 
                 End Try
+                Try
+                    AddRegistrySettings2012()
+                Catch ex As Exception
+
+                End Try
                 ' Help registration runs last, and only for .NET products.
                 Try
                     RegisterHelp()
@@ -475,9 +480,9 @@ Public Class Form1
                 tabKey = My.Computer.Registry.LocalMachine.CreateSubKey("SOFTWARE\Microsoft\Microsoft SDKs\Silverlight\v5.0\AssemblyFoldersEx\" & curInformation.ToolBoxTab & " Demo Assemblies")
                 ' This samples key is a sibling named with the tab text plus " Demo Assemblies",
                 ' not a child of the product key. Its folder is the start-up path cut at its last
-                ' backslash plus "\Samples\Web Pages\": for C:\Prod\Bin it becomes
+                ' folder separator plus "\Samples\Web Pages\": for C:\Prod\Bin it becomes
                 ' C:\Prod\Samples\Web Pages\.
-                tabKey.SetValue("", Application.StartupPath.Substring(0, Application.StartupPath.LastIndexOf("\")) & "\Samples\Web Pages\")
+                tabKey.SetValue("", Application.StartupPath.Substring(0, Application.StartupPath.LastIndexOf(IO.Path.DirectorySeparatorChar)) & "\Samples\Web Pages\")
 
 
             Catch ex As Exception

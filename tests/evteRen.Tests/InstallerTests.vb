@@ -1,0 +1,86 @@
+Imports Xunit
+
+Public Class InstallerTests
+    Private Const NetKey As String = "Software\Microsoft\.NETFramework\{0}\AssemblyFoldersEx\{1}"
+    Private Const SilverlightKey As String = "SOFTWARE\Microsoft\Microsoft SDKs\Silverlight\v5.0\AssemblyFoldersEx\"
+    Private ReadOnly Versions As String() = {"v2.0.50727", "v4.0.30128", "v4.5.50709"}
+
+    Private Shared Function Finished() As Boolean
+        Return Installer.WaitFor(Function() Installer.Windows("^Complete$").Length > 0)
+    End Function
+
+    <Fact>
+    Public Sub DotNetProductRegistersEveryVisualStudioAndItsHelp()
+        Using run As New Installer("StudioControlsNET")
+            run.Start()
+            Assert.True(Finished())
+            Assert.Single(Installer.Windows("^Studio Controls for .NET Install$"))
+            Dim cut As String = run.BinFolder.Substring(0, run.BinFolder.LastIndexOf("ZALVEVIKTech") + 8)
+            For Each version As String In Versions
+                Assert.Equal(run.BinFolder & "\", run.HklmDefault(String.Format(NetKey, version, "StudioControlsNET")))
+                Assert.Equal(cut & "zalvevikBaseAssemblies\", run.HklmDefault(String.Format(NetKey, version, "zalvevik BaseAssemblies")))
+            Next
+            Assert.Equal({"-Q -U cmdfile=H2Reg_ZALVEVIK_HELP.ini", "-Q -R cmdfile=H2Reg_ZALVEVIK_HELP.ini"}, run.HelpLog.Select(Function(l) l.Split(vbTab(0))(0)))
+            run.ClickComplete("Studio Controls for .NET Install")
+            Assert.True(run.Program.WaitForExit(10000))
+        End Using
+    End Sub
+
+    <Theory>
+    <InlineData("zalvevikCalendarSL")>
+    <InlineData("zalvevikScheduleSL")>
+    Public Sub SilverlightProductRegistersWithTheSdkOnly(tab As String)
+        Using run As New Installer(tab)
+            run.Start()
+            Assert.True(Finished())
+            Assert.Single(Installer.Windows("^" & tab & " Install$"))
+            Assert.Single(Installer.Windows("under a tab labeled '" & tab & "'"))
+            Assert.Equal(run.BinFolder, run.HklmDefault(SilverlightKey & tab))
+            Assert.Equal(run.BinFolder, run.HklmDefault(SilverlightKey & tab & "\Toolbox"))
+            Assert.Equal(tab, run.HklmValue(SilverlightKey & tab & "\Toolbox", "TabName"))
+            Assert.Equal(run.Folder & "\Samples\Web Pages\", run.HklmDefault(SilverlightKey & tab & " Demo Assemblies"))
+            Assert.False(IO.Directory.Exists(IO.Path.Combine(run.RegistryPath, "LocalMachine", "software", "microsoft", ".netframework")))
+            Assert.Empty(run.HelpLog)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RunningAgainFromAnotherFolderReplacesTheKeys()
+        Dim registry As String
+        Using first As New Installer("StudioControlsNET")
+            first.Start()
+            Assert.True(Finished())
+            registry = first.RegistryPath
+        End Using
+        Using second As New Installer("StudioControlsNET", registry)
+            second.Start()
+            Assert.True(Finished())
+            For Each version As String In Versions
+                Assert.Equal(second.BinFolder & "\", second.HklmDefault(String.Format(NetKey, version, "StudioControlsNET")))
+            Next
+        End Using
+    End Sub
+
+    <Theory>
+    <InlineData("")>
+    <InlineData("<EvteRen><Other /></EvteRen>")>
+    Public Sub UnreadableInfoFileShowsTheErrorAndCloses(infoXml As String)
+        Using run As New Installer(Nothing, infoXml:=infoXml)
+            run.Start()
+            Assert.True(Installer.WaitFor(Function() Installer.Windows("^Error loading\.\.\.$").Length > 0))
+            Installer.PressEnter(Installer.Windows("^Error loading\.\.\.$")(0))
+            Assert.True(run.Program.WaitForExit(10000))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UnknownProductKeepsTheTitleAndRunsTheDotNetRegistrations()
+        Using run As New Installer("SomethingElse")
+            run.Start()
+            Assert.True(Finished())
+            Assert.Single(Installer.Windows("^Form1$"))
+            Assert.Equal(run.BinFolder & "\", run.HklmDefault(String.Format(NetKey, "v4.5.50709", "SomethingElse")))
+            Assert.Equal(2, run.HelpLog.Length)
+        End Using
+    End Sub
+End Class
