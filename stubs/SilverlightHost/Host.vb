@@ -97,10 +97,54 @@ Public Class Host
                 picker.Value = If(rest Is Nothing, Nothing, CType(If(picker.Value, Date.Today).Date.Add(TimeSpan.ParseExact(rest, "hh\:mm", CultureInfo.InvariantCulture)), Date?))
             Case "focus"
                 Find(Of Control)(words(1)).Focus()
+            Case "cal"
+                Console.WriteLine(Calendar(Find(Of Control)(words(1)), If(rest, "show")))
             Case Else
                 Console.WriteLine("unknown command: " & words(0))
         End Select
     End Sub
+
+    '''<summary>The calendar's text rendering, or one of its gestures (the calendar stand-in).</summary>
+    Private Shared Function Calendar(control As Object, gesture As String) As String
+        Dim args As String() = gesture.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)
+        Dim textAfter = Function(count As Integer) If(gesture.Split({" "c}, count + 1, StringSplitOptions.RemoveEmptyEntries).ElementAtOrDefault(count), "")
+        Select Case args(0)
+            Case "show"
+                Return control.Render()
+            Case "select"
+                If args.Length > 4 Then Return control.SelectTime(CInt(args(1)), Minutes(args(2)), Minutes(args(3)), Day(args(4)))
+                Return control.SelectTime(CInt(args(1)), Minutes(args(2)), Minutes(args(3)))
+            Case "add"
+                Return control.AddAppointment(textAfter(1))
+            Case "text"
+                Return control.EditText(CInt(args(1)), textAfter(2))
+            Case "move"
+                Dim column As Integer? = args.Skip(4).Where(Function(a) Not a.Contains("-")).Select(Function(a) CType(CInt(a), Integer?)).FirstOrDefault()
+                Dim onDay As Date? = args.Skip(4).Where(Function(a) a.Contains("-")).Select(Function(a) CType(Day(a), Date?)).FirstOrDefault()
+                Return control.MoveAppointment(CInt(args(1)), Minutes(args(2)), Minutes(args(3)), column, onDay)
+            Case "click"
+                Return control.ClickAppointment(CInt(args(1)), If(args.Length > 2, CInt(args(2)), 1))
+            Case "button"
+                Return control.PressButton(CInt(args(1)))
+            Case "unselect"
+                Return control.UnselectAppointment(CInt(args(1)))
+            Case "next", "prev"
+                Return control.Navigate(args(0) = "next")
+            Case "week"
+                Return control.ClickWeekSummary(Day(args(1)))
+            Case "press"
+                Return control.Press(CInt(args(1)))
+        End Select
+        Return "unknown calendar gesture: " & args(0)
+    End Function
+
+    Private Shared Function Minutes(time As String) As Integer
+        Return CInt(TimeSpan.ParseExact(time, "h\:mm", CultureInfo.InvariantCulture).TotalMinutes)
+    End Function
+
+    Private Shared Function Day(text As String) As Date
+        Return Date.ParseExact(text, "yyyy-MM-dd", CultureInfo.InvariantCulture)
+    End Function
 
     Private Shared Function IsEnabled(element As FrameworkElement) As Boolean
         Do Until element Is Nothing
