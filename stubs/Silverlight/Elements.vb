@@ -176,6 +176,7 @@ Namespace System.Windows
         End Sub
     End Class
 
+    <ContentProperty("Setters")>
     Public Class Style
         Public Property TargetType As Type
         Public Property BasedOn As Style

@@ -37,7 +37,6 @@ Namespace System.Windows
         Friend Function Write(eventTarget As Object, reader As XamlReader, settings As XamlObjectWriterSettings, names As NameScope) As Object
             settings.ExternalNameScope = names
             settings.RegisterNamesOnExternalNamescope = True
-            settings.XamlSetValueHandler = AddressOf OnSetValue
             eventTargets.Push(eventTarget)
             Try
                 Using writer As New XamlObjectWriter(Context, settings)
@@ -48,13 +47,6 @@ Namespace System.Windows
                 eventTargets.Pop()
             End Try
         End Function
-
-        Private Sub OnSetValue(sender As Object, e As XamlSetValueEventArgs)
-            Dim binding As Data.Binding = TryCast(e.Value, Data.Binding)
-            If binding Is Nothing OrElse Not TypeOf sender Is FrameworkElement Then Return
-            Data.BindingExpression.Attach(DirectCast(sender, FrameworkElement), e.Member.Name, binding)
-            e.Handled = True
-        End Sub
     End Module
 
     Friend Class NameScope
@@ -220,8 +212,13 @@ Namespace System.Windows.Data
         Public Property ElementName As String
         Public Property UpdateSourceTrigger As UpdateSourceTrigger
 
+        '''<summary>Puts the binding in force on the element being read, and gives the property the
+        '''value it has then, so that setting it changes nothing.</summary>
         Public Overrides Function ProvideValue(serviceProvider As IServiceProvider) As Object
-            Return Me
+            Dim target As IProvideValueTarget = DirectCast(serviceProvider.GetService(GetType(IProvideValueTarget)), IProvideValueTarget)
+            Dim element As FrameworkElement = DirectCast(target.TargetObject, FrameworkElement)
+            Dim name As String = CObj(target.TargetProperty).Name
+            Return BindingExpression.Attach(element, name, Me)
         End Function
     End Class
 
@@ -244,12 +241,13 @@ Namespace System.Windows.Data
             Me.binding = binding
         End Sub
 
-        Friend Shared Sub Attach(target As FrameworkElement, propertyName As String, binding As Binding)
+        Friend Shared Function Attach(target As FrameworkElement, propertyName As String, binding As Binding) As Object
             Dim expression As New BindingExpression(target, FindProperty(target, propertyName), binding)
             target.Bindings.Add(expression)
             If binding.Mode = BindingMode.TwoWay Then AddHandler target.Changed, AddressOf expression.OnTargetChanged
             expression.Update()
-        End Sub
+            Return expression.targetProperty.GetValue(target)
+        End Function
 
         Friend Shared Sub RefreshTree(root As FrameworkElement)
             For Each element As FrameworkElement In {root}.Concat(root.Descendants()).ToList()

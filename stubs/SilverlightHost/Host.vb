@@ -29,6 +29,8 @@ Public Class Host
     Public Sub Start()
         MessageBox.ReadAnswer = AddressOf NextLine
         Application.Guard(Sub() app = DirectCast(Activator.CreateInstance(appType), Application))
+        Deployment.Current.Dispatcher.RunQueued()
+        If app Is Nothing Then Throw New ApplicationStoppedException(New InvalidOperationException(appType.Name & " could not be created"))
         app.Start()
         Deployment.Current.Dispatcher.RunQueued()
     End Sub
