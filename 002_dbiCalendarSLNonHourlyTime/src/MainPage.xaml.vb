@@ -222,7 +222,7 @@ Public Class MainPage
         ' Each newline character is a separate separator, so a file with CR LF line ends gives an
         ' empty entry after every line. This is why markers advance n by 2 and zero-length entries
         ' are skipped.
-        teeTimeText = myString.Split(Environment.NewLine.ToCharArray)
+        teeTimeText = myString.Split(vbCrLf.ToCharArray)
         Dim n As Integer
         Dim minutesFromStart As Integer
         Dim courseNumber As Integer

@@ -63,50 +63,72 @@ Public Class Host
             app.Quit()
             Return False
         End If
-        Application.Guard(Sub() Perform(words))
+        Try
+            Application.Guard(Prepare(words))
+        Catch ex As InputException
+            Console.WriteLine(ex.Message)
+        End Try
         Deployment.Current.Dispatcher.RunQueued()
         Return True
     End Function
 
-    Private Sub Perform(words As String())
+    ''' <summary>What the command does, once its element is found.</summary>
+    Private Function Prepare(words As String()) As Action
         Dim rest As String = If(words.Length > 2, words(2), Nothing)
         Select Case words(0)
             Case "tree"
-                Print(DirectCast(app.RootVisual, FrameworkElement), 0)
-                For Each window As ChildWindow In ChildWindow.OpenWindows.ToList()
-                    Print(window, 0)
-                Next
+                Return Sub()
+                           Print(DirectCast(app.RootVisual, FrameworkElement), 0)
+                           For Each window As ChildWindow In ChildWindow.OpenWindows.ToList()
+                               Print(window, 0)
+                           Next
+                       End Sub
             Case "click"
                 Dim button As ButtonBase = Find(Of ButtonBase)(words(1))
-                If IsEnabled(button) Then button.OnClick() Else Console.WriteLine(words(1) & " is disabled")
+                Return Sub() If IsEnabled(button) Then button.OnClick() Else Console.WriteLine(words(1) & " is disabled")
             Case "check", "uncheck"
                 Dim box As ToggleButton = Find(Of ToggleButton)(words(1))
-                If Not IsEnabled(box) Then
-                    Console.WriteLine(words(1) & " is disabled")
-                ElseIf (box.IsChecked = True) <> (words(0) = "check") Then
-                    box.OnClick()
-                End If
+                Return Sub()
+                           If Not IsEnabled(box) Then
+                               Console.WriteLine(words(1) & " is disabled")
+                           ElseIf (box.IsChecked = True) <> (words(0) = "check") Then
+                               box.OnClick()
+                           End If
+                       End Sub
             Case "type"
-                Find(Of TextBox)(words(1)).Text = If(rest, "")
+                Dim box As TextBox = Find(Of TextBox)(words(1))
+                Return Sub() box.Text = If(rest, "")
             Case "key"
-                Find(Of TextBox)(words(1)).RaiseKeyDown(New KeyEventArgs(DirectCast([Enum].Parse(GetType(Key), rest, True), Key)))
+                Dim box As TextBox = Find(Of TextBox)(words(1))
+                Return Sub() box.RaiseKeyDown(New KeyEventArgs(DirectCast([Enum].Parse(GetType(Key), rest, True), Key)))
             Case "select"
-                Find(Of Selector)(words(1)).SelectedIndex = Integer.Parse(rest)
+                Dim list As Selector = Find(Of Selector)(words(1))
+                Return Sub() list.SelectedIndex = Integer.Parse(rest)
             Case "date"
-                Find(Of DatePicker)(words(1)).SelectedDate = If(rest Is Nothing, Nothing, CType(Date.ParseExact(rest, "yyyy-MM-dd", CultureInfo.InvariantCulture), Date?))
+                Dim picker As DatePicker = Find(Of DatePicker)(words(1))
+                Return Sub() picker.SelectedDate = If(rest Is Nothing, Nothing, CType(Day(rest), Date?))
             Case "time"
                 Dim picker As TimePicker = Find(Of TimePicker)(words(1))
-                picker.Value = If(rest Is Nothing, Nothing, CType(If(picker.Value, Date.Today).Date.Add(TimeSpan.ParseExact(rest, "hh\:mm", CultureInfo.InvariantCulture)), Date?))
+                Return Sub() picker.Value = If(rest Is Nothing, Nothing, CType(If(picker.Value, Date.Today).Date.AddMinutes(Minutes(rest)), Date?))
             Case "focus"
-                Find(Of Control)(words(1)).Focus()
+                Dim control As Control = Find(Of Control)(words(1))
+                Return Sub() control.Focus()
             Case "cal"
-                Console.WriteLine(Calendar(Find(Of Control)(words(1)), If(rest, "show")))
-            Case Else
-                Console.WriteLine("unknown command: " & words(0))
+                Dim control As Control = Find(Of Control)(words(1))
+                Return Sub() Console.WriteLine(Calendar(control, If(rest, "show")))
         End Select
-    End Sub
+        Throw New InputException("unknown command: " & words(0))
+    End Function
 
-    '''<summary>The calendar's text rendering, or one of its gestures (the calendar stand-in).</summary>
+    ''' <summary>A command that names no element, or no command at all.</summary>
+    Private Class InputException
+        Inherits Exception
+        Public Sub New(message As String)
+            MyBase.New(message)
+        End Sub
+    End Class
+
+    ''' <summary>The calendar's text rendering, or one of its gestures (the calendar stand-in).</summary>
     Private Shared Function Calendar(control As Object, gesture As String) As String
         Dim args As String() = gesture.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)
         Dim textAfter = Function(count As Integer) If(gesture.Split({" "c}, count + 1, StringSplitOptions.RemoveEmptyEntries).ElementAtOrDefault(count), "")
@@ -168,10 +190,10 @@ Public Class Host
         roots.Add(DirectCast(app.RootVisual, FrameworkElement))
         Dim found As FrameworkElement = roots.Select(Function(r) TryCast(r.FindName(name), FrameworkElement)).FirstOrDefault(Function(f) f IsNot Nothing)
         If found Is Nothing Then found = roots.SelectMany(Function(r) {r}.Concat(r.Descendants())).FirstOrDefault(Function(e) e.Name = name)
-        If found Is Nothing Then Throw New ArgumentException("no element " & name)
+        If found Is Nothing Then Throw New InputException("no element " & name)
         If index >= 0 Then found = DirectCast(found, ItemsControl).Generated(index)
         Dim wanted As T = If(TryCast(found, T), found.Descendants().OfType(Of T)().FirstOrDefault())
-        If wanted Is Nothing Then Throw New ArgumentException(name & " holds no " & GetType(T).Name)
+        If wanted Is Nothing Then Throw New InputException(name & " holds no " & GetType(T).Name)
         Return wanted
     End Function
 

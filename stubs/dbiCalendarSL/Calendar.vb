@@ -534,6 +534,7 @@ Namespace Dbi.SLControl.dbiCalendar
             If _taskBarWidth > 0 Then text.Append(" [task bar " & _taskBarWidth & "]")
             If _appointmentRightMargin > 0 Then text.Append(" [margin " & _appointmentRightMargin & "]")
             If _appInfoDisplayLocation AndAlso appointment.Location <> "" Then text.Append(" [location " & appointment.Location & "]")
+            If appointment.Tag IsNot Nothing Then text.Append(" tag " & CStr(appointment.Tag))
             If appointment.AllDayEvent Then text.Append(" (all day)")
             If appointment.ReadOnly Then text.Append(" (read only)")
             If appointment.Locked Then text.Append(" (locked)")
