@@ -216,6 +216,7 @@ Partial Public Class appointmentDetail
         ' with at most the single saved item.
         appointment4Detail.Start = hold4Detail.Start
         appointment4Detail.End = hold4Detail.End
+        appointment4Detail.Text = hold4Detail.Text
         appointment4Detail.Locations.Clear()
         ' Location is blanked before the restore, so an appointment that started without a
         ' location loses any address a radio button gave it.
