@@ -25,9 +25,9 @@ Partial Public Class zalvaFen
             ' value to the TimePicker, which shows its time of day. A picker change here can raise
             ' its change event and re-enter setMyValue.
             _myValue = value
+            myTime.Value = value
             myDate.DisplayDate = value.Date
             myDate.SelectedDate = value.Date
-            myTime.Value = value
             SetValue(myValueProperty, value)
         End Set
     End Property

@@ -301,7 +301,7 @@ Namespace System.IO.IsolatedStorage
         ''' <summary>The isolated storage folder of the running application.</summary>
         Friend Shared Function StoreFolder() As String
             Dim name As String = Windows.Application.Current.GetType().Assembly.GetName().Name
-            Dim folder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "SilverlightIsolatedStorage", name)
+            Dim folder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData, Environment.SpecialFolderOption.Create), "SilverlightIsolatedStorage", name)
             Directory.CreateDirectory(folder)
             Return folder
         End Function

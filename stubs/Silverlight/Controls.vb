@@ -213,10 +213,7 @@ Namespace System.Windows.Controls
             Generated.Clear()
             For Each item As Object In ItemList()
                 Dim visual As FrameworkElement = TryCast(item, FrameworkElement)
-                If visual Is Nothing AndAlso _itemTemplate IsNot Nothing Then
-                    visual = _itemTemplate.LoadContent()
-                    visual.DataContext = item
-                End If
+                If visual Is Nothing AndAlso _itemTemplate IsNot Nothing Then visual = _itemTemplate.LoadContent(item)
                 Generated.Add(visual)
                 Adopt(visual)
             Next

@@ -22,6 +22,9 @@ Namespace System.Windows
             End Get
         End Property
 
+        '''<summary>The item whose template is being read: its bindings resolve against it at once.</summary>
+        Friend Property TemplateItem As Object
+
         Friend Sub Load(component As Object, stream As Stream)
             Dim names As New NameScope
             Using reader As New XamlXmlReader(stream, Context, New XamlXmlReaderSettings With {.LocalAssembly = component.GetType().Assembly})
@@ -133,11 +136,23 @@ Namespace System.Windows
         Public Property Template As Object
 
         Public Function LoadContent() As DependencyObject
+            Return LoadContent(Nothing)
+        End Function
+
+        '''<summary>The item's visual; its bindings take their values before its events are joined.</summary>
+        Friend Function LoadContent(item As Object) As FrameworkElement
             Dim content As TemplateContent = DirectCast(Template, TemplateContent)
             Dim names As New NameScope
-            Dim root As FrameworkElement = DirectCast(XamlLoading.Write(content.Page, content.Nodes.GetReader(), New XamlObjectWriterSettings, names), FrameworkElement)
-            root.NameScope = names.Names
-            Return root
+            Dim outer As Object = XamlLoading.TemplateItem
+            XamlLoading.TemplateItem = item
+            Try
+                Dim root As FrameworkElement = DirectCast(XamlLoading.Write(content.Page, content.Nodes.GetReader(), New XamlObjectWriterSettings, names), FrameworkElement)
+                root.NameScope = names.Names
+                root.DataContext = item
+                Return root
+            Finally
+                XamlLoading.TemplateItem = outer
+            End Try
         End Function
 
         Private Class TemplateContent
@@ -268,7 +283,7 @@ Namespace System.Windows.Data
             watched.Clear()
             sourceObject = Nothing
             sourceProperty = Nothing
-            Dim current As Object = If(binding.ElementName IsNot Nothing, target.FindName(binding.ElementName), target.DataContext)
+            Dim current As Object = If(binding.ElementName IsNot Nothing, target.FindName(binding.ElementName), If(target.DataContext, XamlLoading.TemplateItem))
             If current Is Nothing Then Return
             Dim steps As String() = If(String.IsNullOrEmpty(binding.Path) OrElse binding.Path = ".", {}, binding.Path.Split("."c))
             For Each [step] As String In steps

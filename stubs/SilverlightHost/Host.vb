@@ -234,6 +234,7 @@ Public Class Host
         End If
         If TypeOf element Is Control AndAlso Not DirectCast(element, Control).IsEnabled Then text &= " (disabled)"
         If element.Visibility = Visibility.Collapsed Then text &= " (collapsed)"
+        If element Is Control.FocusedElement Then text &= " (focused)"
         Return text
     End Function
 End Class

@@ -10,12 +10,14 @@ Public Class Plugin
     Private ReadOnly lines As New Queue(Of String)
     Private ReadOnly host As SilverlightHost.Host
     Public ReadOnly Errors As New StringWriter
+    ''' <summary>What the start printed.</summary>
+    Public ReadOnly Started As String
 
     Public Sub New(app As Type, Optional storage As String = Nothing)
         Environment.SetEnvironmentVariable("XDG_DATA_HOME", If(storage, NewStorage()))
         host = New SilverlightHost.Host(app.Assembly, New LineReader(lines))
         Console.SetError(Errors)
-        Run(Sub() host.Start())
+        Started = Run(Sub() host.Start())
     End Sub
 
     Public Shared Function NewStorage() As String
