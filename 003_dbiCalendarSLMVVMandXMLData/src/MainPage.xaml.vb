@@ -19,7 +19,15 @@ Partial Public Class MainPage
         InitializeComponent()
 
         ' Provide ViewModel to lay out and interact with data
-        Me.DataContext = New MainPageViewModel
+        Dim viewModel As New MainPageViewModel
+        Me.DataContext = viewModel
+        For Each viewButton As Button In {buttonDayView, ButtonWorkWeekView, ButtonWeek, ButtonWeekView, ButtonMonthView}
+            AddHandler viewButton.Click, AddressOf viewModel.SetCalendarView
+        Next
+        AddHandler buttonXMLDatabase.Click, AddressOf viewModel.XMLDatabase_Click
+        AddHandler dbiCalendarSL1.Loaded, AddressOf viewModel.dbiCalendarSL1_Loaded
+        AddHandler dbiCalendarSL1.NavigationButtonClick, AddressOf viewModel.NavigationButtonClick
+        AddHandler dbiCalendarSL1.AppButtonClick, AddressOf viewModel.AppButtonClick
     End Sub
 #End Region
 
