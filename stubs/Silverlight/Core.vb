@@ -142,6 +142,14 @@ Namespace System.Windows
         Justify
     End Enum
 
+    ''' <summary>Base of the converters of XAML attribute text.</summary>
+    Public MustInherit Class TextConverter
+        Inherits TypeConverter
+        Public Overrides Function CanConvertFrom(context As ITypeDescriptorContext, sourceType As Type) As Boolean
+            Return sourceType Is GetType(String)
+        End Function
+    End Class
+
     <TypeConverter(GetType(ThicknessConverter))>
     Public Structure Thickness
         Public Sub New(uniformLength As Double)
@@ -160,10 +168,7 @@ Namespace System.Windows
     End Structure
 
     Public Class ThicknessConverter
-        Inherits TypeConverter
-        Public Overrides Function CanConvertFrom(context As ITypeDescriptorContext, sourceType As Type) As Boolean
-            Return sourceType Is GetType(String)
-        End Function
+        Inherits TextConverter
         Public Overrides Function ConvertFrom(context As ITypeDescriptorContext, culture As CultureInfo, value As Object) As Object
             Dim parts As Double() = CStr(value).Split(","c).Select(Function(p) Double.Parse(p, CultureInfo.InvariantCulture)).ToArray()
             If parts.Length = 1 Then Return New Thickness(parts(0))
@@ -189,10 +194,7 @@ Namespace System.Windows
     End Structure
 
     Public Class GridLengthConverter
-        Inherits TypeConverter
-        Public Overrides Function CanConvertFrom(context As ITypeDescriptorContext, sourceType As Type) As Boolean
-            Return sourceType Is GetType(String)
-        End Function
+        Inherits TextConverter
         Public Overrides Function ConvertFrom(context As ITypeDescriptorContext, culture As CultureInfo, value As Object) As Object
             Dim text As String = CStr(value).Trim()
             If text.Equals("Auto", StringComparison.OrdinalIgnoreCase) Then Return New GridLength(1, GridUnitType.Auto)
@@ -205,10 +207,7 @@ Namespace System.Windows
 
     ''' <summary>A length that may be written "Auto" (not a number).</summary>
     Public Class LengthConverter
-        Inherits TypeConverter
-        Public Overrides Function CanConvertFrom(context As ITypeDescriptorContext, sourceType As Type) As Boolean
-            Return sourceType Is GetType(String)
-        End Function
+        Inherits TextConverter
         Public Overrides Function ConvertFrom(context As ITypeDescriptorContext, culture As CultureInfo, value As Object) As Object
             Dim text As String = CStr(value)
             Return If(text.Equals("Auto", StringComparison.OrdinalIgnoreCase), Double.NaN, Double.Parse(text, CultureInfo.InvariantCulture))

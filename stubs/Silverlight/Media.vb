@@ -45,10 +45,7 @@ Namespace System.Windows.Media
 
     ''' <summary>"#AARRGGBB", "#RRGGBB" or a colour name.</summary>
     Public Class BrushConverter
-        Inherits TypeConverter
-        Public Overrides Function CanConvertFrom(context As ITypeDescriptorContext, sourceType As Type) As Boolean
-            Return sourceType Is GetType(String)
-        End Function
+        Inherits TextConverter
         Public Overrides Function ConvertFrom(context As ITypeDescriptorContext, culture As CultureInfo, value As Object) As Object
             Dim text As String = CStr(value).Trim()
             If text.StartsWith("#") Then
@@ -67,10 +64,7 @@ Namespace System.Windows.Media
     End Class
 
     Public Class ImageSourceConverter
-        Inherits TypeConverter
-        Public Overrides Function CanConvertFrom(context As ITypeDescriptorContext, sourceType As Type) As Boolean
-            Return sourceType Is GetType(String)
-        End Function
+        Inherits TextConverter
         Public Overrides Function ConvertFrom(context As ITypeDescriptorContext, culture As CultureInfo, value As Object) As Object
             Return New Imaging.BitmapImage(New Uri(CStr(value), UriKind.RelativeOrAbsolute))
         End Function

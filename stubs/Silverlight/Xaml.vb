@@ -108,14 +108,11 @@ Namespace System.Windows
 
         ''' <summary>A method name becomes a delegate to that method of the page being loaded.</summary>
         Private Class HandlerConverter
-            Inherits TypeConverter
+            Inherits TextConverter
             Private ReadOnly handlerType As Type
             Public Sub New(handlerType As Type)
                 Me.handlerType = handlerType
             End Sub
-            Public Overrides Function CanConvertFrom(context As ITypeDescriptorContext, sourceType As Type) As Boolean
-                Return sourceType Is GetType(String)
-            End Function
             Public Overrides Function ConvertFrom(context As ITypeDescriptorContext, culture As CultureInfo, value As Object) As Object
                 Dim target As Object = XamlLoading.EventTarget
                 Dim type As Type = target.GetType()

@@ -328,7 +328,7 @@ Namespace Dbi.SLControl.dbiCalendar
         End Sub
 
         Private Sub Replace(Of T)(ByRef field As T, value As T, name As String)
-            If field IsNot Nothing Then Unwatch(field)
+            If field IsNot Nothing Then Watch(field, False)
             field = value
             If value IsNot Nothing Then Watch(value)
             OnChanged(name)
@@ -336,31 +336,21 @@ Namespace Dbi.SLControl.dbiCalendar
         End Sub
 
         ''' <summary>A change of a collection, or of an item in it, redraws.</summary>
-        Private Sub Watch(collection As Object)
-            AddHandler DirectCast(collection, INotifyCollectionChanged).CollectionChanged, AddressOf CollectionChanged
-            For Each item As Object In DirectCast(collection, IEnumerable)
-                If TypeOf item Is INotifyPropertyChanged Then AddHandler DirectCast(item, INotifyPropertyChanged).PropertyChanged, AddressOf ItemChanged
-            Next
+        Private Sub Watch(collection As Object, Optional start As Boolean = True)
+            Dim notifier As INotifyCollectionChanged = DirectCast(collection, INotifyCollectionChanged)
+            If start Then AddHandler notifier.CollectionChanged, AddressOf CollectionChanged Else RemoveHandler notifier.CollectionChanged, AddressOf CollectionChanged
+            Follow(DirectCast(collection, IEnumerable), start)
         End Sub
 
-        Private Sub Unwatch(collection As Object)
-            RemoveHandler DirectCast(collection, INotifyCollectionChanged).CollectionChanged, AddressOf CollectionChanged
-            For Each item As Object In DirectCast(collection, IEnumerable)
-                If TypeOf item Is INotifyPropertyChanged Then RemoveHandler DirectCast(item, INotifyPropertyChanged).PropertyChanged, AddressOf ItemChanged
+        Private Sub Follow(items As IEnumerable, start As Boolean)
+            For Each item As INotifyPropertyChanged In items.OfType(Of INotifyPropertyChanged)()
+                If start Then AddHandler item.PropertyChanged, AddressOf ItemChanged Else RemoveHandler item.PropertyChanged, AddressOf ItemChanged
             Next
         End Sub
 
         Private Sub CollectionChanged(sender As Object, e As NotifyCollectionChangedEventArgs)
-            For Each item As Object In If(e.OldItems, New List(Of Object))
-                If TypeOf item Is INotifyPropertyChanged Then RemoveHandler DirectCast(item, INotifyPropertyChanged).PropertyChanged, AddressOf ItemChanged
-            Next
-            For Each item As Object In If(e.NewItems, New List(Of Object))
-                If TypeOf item Is INotifyPropertyChanged Then AddHandler DirectCast(item, INotifyPropertyChanged).PropertyChanged, AddressOf ItemChanged
-            Next
-            If e.Action = NotifyCollectionChangedAction.Reset Then
-                Unwatch(sender)
-                Watch(sender)
-            End If
+            If e.OldItems IsNot Nothing Then Follow(e.OldItems, False)
+            If e.NewItems IsNot Nothing Then Follow(e.NewItems, True)
             If sender Is _appointments AndAlso selected IsNot Nothing AndAlso Not _appointments.Contains(selected) Then selected = Nothing
             Invalidate()
         End Sub
@@ -431,8 +421,7 @@ Namespace Dbi.SLControl.dbiCalendar
         End Function
 
         Private Shared Function ResourceTitle(resource As Object) As String
-            If TypeOf resource Is dbiContactItem Then Return DirectCast(resource, dbiContactItem).Title
-            Return DirectCast(resource, dbiLocationItem).Title
+            Return DirectCast(resource, dbiResourceItem).Title
         End Function
 
         Private Function InDeadZone(day As Date, startMinute As Integer, endMinute As Integer, column As Integer) As Boolean
@@ -499,9 +488,9 @@ Namespace Dbi.SLControl.dbiCalendar
         End Sub
 
         Private Shared Function ColumnBrushes(resource As Object) As String
-            Dim background As Brush = If(TypeOf resource Is dbiContactItem, DirectCast(resource, dbiContactItem).CalendarBackground, DirectCast(resource, dbiLocationItem).CalendarBackground)
-            Dim title As Brush = If(TypeOf resource Is dbiContactItem, DirectCast(resource, dbiContactItem).TitleForeground, DirectCast(resource, dbiLocationItem).TitleForeground)
-            Return If(background Is Nothing, "", " background " & background.ToString()) & If(title Is Nothing, "", " title " & title.ToString())
+            Dim item As dbiResourceItem = DirectCast(resource, dbiResourceItem)
+            Return If(item.CalendarBackground Is Nothing, "", " background " & item.CalendarBackground.ToString()) &
+                   If(item.TitleForeground Is Nothing, "", " title " & item.TitleForeground.ToString())
         End Function
 
         Private Sub DrawHeader(day As Date, resource As Object, text As String, rect As Rect, label As String)

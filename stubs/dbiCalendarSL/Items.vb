@@ -70,12 +70,10 @@ Namespace Dbi.SLControl.dbiCalendar
         End Sub
     End Class
 
-    ''' <summary>A person: a day-view column when AppointmentType is Contact.</summary>
-    Public Class dbiContactItem
+    ''' <summary>A contact or a location: what a day-view column can stand for.</summary>
+    Public MustInherit Class dbiResourceItem
         Inherits dbiItem
         Private _title As String = ""
-        Public Property FirstName As String = ""
-        Public Property LastName As String = ""
         Public Property Title As String
             Get
                 Return _title
@@ -87,7 +85,6 @@ Namespace Dbi.SLControl.dbiCalendar
         Public Property Address As String = ""
         Public Property City As String = ""
         Public Property State As String = ""
-        Public Property CompanyName As String = ""
         Public Property EntryID As String = ""
         Public Property CalendarBackground As Brush
         Public Property TitleForeground As Brush
@@ -96,33 +93,23 @@ Namespace Dbi.SLControl.dbiCalendar
         End Function
     End Class
 
+    ''' <summary>A person: a day-view column when AppointmentType is Contact.</summary>
+    Public Class dbiContactItem
+        Inherits dbiResourceItem
+        Public Property FirstName As String = ""
+        Public Property LastName As String = ""
+        Public Property CompanyName As String = ""
+    End Class
+
     ''' <summary>A place: a day-view column when grouped by location.</summary>
     Public Class dbiLocationItem
-        Inherits dbiItem
-        Private _title As String = ""
+        Inherits dbiResourceItem
         Public Sub New()
         End Sub
         Public Sub New(title As String)
-            _title = title
+            Me.Title = title
         End Sub
-        Public Property Title As String
-            Get
-                Return _title
-            End Get
-            Set(value As String)
-                SetField(_title, value)
-            End Set
-        End Property
-        Public Property Address As String = ""
         Public Property Address2 As String = ""
-        Public Property City As String = ""
-        Public Property State As String = ""
-        Public Property EntryID As String = ""
-        Public Property CalendarBackground As Brush
-        Public Property TitleForeground As Brush
-        Public Overrides Function ToString() As String
-            Return Title
-        End Function
     End Class
 
     Public Class dbiTaskItem
