@@ -14,7 +14,6 @@ Namespace System.Windows
 
     Public Class StartupEventArgs
         Inherits EventArgs
-        Public ReadOnly Property InitParams As New Dictionary(Of String, String)
     End Class
 
     Public Class ApplicationUnhandledExceptionEventArgs
@@ -137,8 +136,6 @@ Namespace System.Windows
         None
         OK
         Cancel
-        Yes
-        No
     End Enum
 
     ''' <summary>Writes the box to the output; an OK/Cancel box takes the user's answer ("ok" or
@@ -183,10 +180,6 @@ Namespace System.Windows.Threading
             Return New DispatcherOperation
         End Function
 
-        Public Function CheckAccess() As Boolean
-            Return True
-        End Function
-
         Friend Sub RunQueued()
             Do While queue.Count > 0
                 Application.Guard(queue.Dequeue())
@@ -201,8 +194,6 @@ Namespace System.Windows.Browser
     Public Enum MouseButtons
         Left
         Right
-        Middle
-        None
     End Enum
 
     Public NotInheritable Class HtmlPage
@@ -237,12 +228,7 @@ Namespace System.Windows.Input
 
     Public Enum Key
         None
-        Back
-        Tab
         Enter
-        Escape
-        Space
-        Delete
     End Enum
 
     Public Delegate Sub KeyEventHandler(sender As Object, e As KeyEventArgs)

@@ -43,9 +43,7 @@ Namespace System.Windows.Controls.Primitives
         Private _isChecked As Boolean? = False
         Public Event Checked As RoutedEventHandler
         Public Event Unchecked As RoutedEventHandler
-        Public Event Indeterminate As RoutedEventHandler
 
-        Public Property IsThreeState As Boolean
         Public Property IsChecked As Boolean?
             Get
                 Return _isChecked
@@ -60,8 +58,6 @@ Namespace System.Windows.Controls.Primitives
                     RaiseEvent Checked(Me, args)
                 ElseIf value = False Then
                     RaiseEvent Unchecked(Me, args)
-                Else
-                    RaiseEvent Indeterminate(Me, args)
                 End If
             End Set
         End Property
@@ -147,11 +143,6 @@ Namespace System.Windows.Controls
                 SetField(_text, If(value, ""), "Text")
             End Set
         End Property
-        Public Property TextWrapping As TextWrapping = TextWrapping.NoWrap
-        Public Property TextAlignment As TextAlignment = TextAlignment.Left
-        Public Property AcceptsReturn As Boolean
-        Public Property IsReadOnly As Boolean
-        Public Property MaxLength As Integer
     End Class
 
     Public Class ItemCollection
@@ -173,7 +164,6 @@ Namespace System.Windows.Controls
         End Sub
 
         Public ReadOnly Property Items As New ItemCollection
-        Public Property DisplayMemberPath As String
 
         Public Property ItemsSource As IEnumerable
             Get
@@ -282,7 +272,6 @@ Namespace System.Windows.Controls
     Public Class TabItem
         Inherits ContentControl
         Public Property Header As Object
-        Public Property IsSelected As Boolean
     End Class
 
     ''' <summary>Show is not modal: it opens the window (the host lists it) and raises its Loaded;
@@ -292,11 +281,8 @@ Namespace System.Windows.Controls
 
         Private _dialogResult As Boolean?
         Friend Shared ReadOnly OpenWindows As New List(Of ChildWindow)
-        Public Event Closed As EventHandler
 
         Public Property Title As Object
-        Public Property HasCloseButton As Boolean = True
-        Public Property OverlayBrush As Media.Brush
 
         Public Property DialogResult As Boolean?
             Get
@@ -317,7 +303,6 @@ Namespace System.Windows.Controls
         Public Sub Close()
             If Not OpenWindows.Remove(Me) Then Return
             Hide()
-            RaiseEvent Closed(Me, EventArgs.Empty)
         End Sub
     End Class
 
@@ -349,7 +334,6 @@ Namespace System.Windows.Controls
                 SetField(_displayDate, value, "DisplayDate")
             End Set
         End Property
-        Public Property SelectedDateFormat As Object
     End Class
 
     ''' <summary>The time picker; it starts at today 00:00.</summary>
@@ -371,7 +355,6 @@ Namespace System.Windows.Controls
                 RaiseEvent ValueChanged(Me, New RoutedPropertyChangedEventArgs(Of Date?)(old, value))
             End Set
         End Property
-        Public Property Format As Object
     End Class
 
 End Namespace

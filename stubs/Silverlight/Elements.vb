@@ -22,7 +22,6 @@ Namespace System.Windows
         End Property
         Public Property RenderTransform As Object
         Public Property RenderTransformOrigin As Object
-        Public Property Opacity As Double = 1
 
         Public Event GotFocus As RoutedEventHandler
         Public Event KeyDown As KeyEventHandler
@@ -73,12 +72,9 @@ Namespace System.Windows
         <TypeConverter(GetType(LengthConverter))> Public Property Height As Double = Double.NaN
         Public Property MinWidth As Double
         Public Property MinHeight As Double
-        Public Property MaxWidth As Double = Double.PositiveInfinity
-        Public Property MaxHeight As Double = Double.PositiveInfinity
         Public Property Margin As Thickness
         Public Property HorizontalAlignment As HorizontalAlignment = HorizontalAlignment.Stretch
         Public Property VerticalAlignment As VerticalAlignment = VerticalAlignment.Stretch
-        Public Property Cursor As Object
 
         Public Property Style As Style
             Get
@@ -179,11 +175,9 @@ Namespace System.Windows
     <ContentProperty("Setters")>
     Public Class Style
         Public Property TargetType As Type
-        Public Property BasedOn As Style
         Public ReadOnly Property Setters As New SetterBaseCollection
 
         Friend Sub Apply(element As FrameworkElement)
-            BasedOn?.Apply(element)
             For Each setter As Setter In Setters
                 Dim [property] = element.GetType().GetProperty(setter.Property)
                 Dim value As Object = setter.Value
@@ -233,15 +227,9 @@ Namespace System.Windows.Controls
         End Property
         Public Property Background As Brush
         Public Property Foreground As Brush
-        Public Property BorderBrush As Brush
-        Public Property BorderThickness As Thickness
-        Public Property Padding As Thickness
         Public Property FontSize As Double = 11
         Public Property FontWeight As Object
         Public Property FontFamily As Object
-        Public Property FontStyle As Object
-        Public Property TabIndex As Integer
-        Public Property IsTabStop As Boolean = True
 
         ''' <summary>Gives this control the focus; GotFocus goes to it and then to its ancestors.</summary>
         Public Function Focus() As Boolean
@@ -271,8 +259,6 @@ Namespace System.Windows.Controls
                 If SetField(_content, value, "Content") Then Adopt(value)
             End Set
         End Property
-        Public Property HorizontalContentAlignment As HorizontalAlignment
-        Public Property VerticalContentAlignment As VerticalAlignment
 
         Friend Overrides Function LogicalChildren() As IEnumerable(Of FrameworkElement)
             Return If(TypeOf _content Is FrameworkElement, {DirectCast(_content, FrameworkElement)}, MyBase.LogicalChildren())
@@ -346,7 +332,6 @@ Namespace System.Windows.Controls
         Inherits Panel
         Public ReadOnly Property RowDefinitions As New Collection(Of RowDefinition)
         Public ReadOnly Property ColumnDefinitions As New Collection(Of ColumnDefinition)
-        Public Property ShowGridLines As Boolean
 
         Public Shared Function GetRow(element As FrameworkElement) As Integer
             Return element.GetAttached(Of Integer)("Grid.Row")
@@ -377,13 +362,11 @@ Namespace System.Windows.Controls
     Public Class RowDefinition
         Inherits DependencyObject
         Public Property Height As New GridLength(1, GridUnitType.Star)
-        Public Property MinHeight As Double
     End Class
 
     Public Class ColumnDefinition
         Inherits DependencyObject
         Public Property Width As New GridLength(1, GridUnitType.Star)
-        Public Property MinWidth As Double
     End Class
 
     Public Class StackPanel
@@ -407,31 +390,6 @@ Namespace System.Windows.Controls
         End Sub
     End Class
 
-    <ContentProperty("Child")>
-    Public Class Border
-        Inherits FrameworkElement
-        Private _child As UIElement
-        Public Property Child As UIElement
-            Get
-                Return _child
-            End Get
-            Set(value As UIElement)
-                Release(_child)
-                _child = value
-                Adopt(value)
-            End Set
-        End Property
-        Public Property Background As Brush
-        Public Property BorderBrush As Brush
-        Public Property BorderThickness As Thickness
-        Public Property CornerRadius As Object
-        Public Property Padding As Thickness
-
-        Friend Overrides Function LogicalChildren() As IEnumerable(Of FrameworkElement)
-            Return If(TypeOf _child Is FrameworkElement, {DirectCast(_child, FrameworkElement)}, MyBase.LogicalChildren())
-        End Function
-    End Class
-
     <ContentProperty("Text")>
     Public Class TextBlock
         Inherits FrameworkElement
@@ -448,9 +406,7 @@ Namespace System.Windows.Controls
         Public Property FontSize As Double = 11
         Public Property FontWeight As Object
         Public Property FontFamily As Object
-        Public Property FontStyle As Object
         Public Property TextWrapping As TextWrapping = TextWrapping.NoWrap
-        Public Property TextAlignment As TextAlignment = TextAlignment.Left
     End Class
 
     Public Class Image
@@ -466,8 +422,6 @@ Namespace System.Windows.Shapes
     Public Class Rectangle
         Inherits FrameworkElement
         Public Property Fill As Brush
-        Public Property Stroke As Brush
-        Public Property StrokeThickness As Double
         Public Property RadiusX As Double
         Public Property RadiusY As Double
     End Class

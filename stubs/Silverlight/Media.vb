@@ -20,14 +20,11 @@ Namespace System.Windows.Media
 
     Public NotInheritable Class Colors
         Public Shared ReadOnly Property Black As Color = Color.FromArgb(255, 0, 0, 0)
-        Public Shared ReadOnly Property White As Color = Color.FromArgb(255, 255, 255, 255)
-        Public Shared ReadOnly Property Transparent As Color = Color.FromArgb(0, 255, 255, 255)
     End Class
 
     <TypeConverter(GetType(BrushConverter))>
     Public MustInherit Class Brush
         Inherits DependencyObject
-        Public Property Opacity As Double = 1
     End Class
 
     Public Class SolidColorBrush
@@ -88,8 +85,6 @@ Namespace System.Windows.Media
 
     Public Class TranslateTransform
         Inherits Transform
-        Public Property X As Double
-        Public Property Y As Double
     End Class
 
     <ContentProperty("Children")>

@@ -472,7 +472,7 @@ Namespace Dbi.SLControl.dbiCalendar
                         DrawHeader(day, columns(c), ResourceTitle(columns(c)), New Rect(left, HeaderHeight, ColumnWidth, HeaderHeight), "  column " & c & brushes)
                     End If
                     For slot As Integer = _timeStart To _timeEnd - 1 Step _slotMinutes
-                        Dim cell As New AfterUserDrawnDayViewCellEventArgs With {.Date = day, .Column = c, .Start = slot, .End = slot + _slotMinutes,
+                        Dim cell As New AfterUserDrawnDayViewCellEventArgs With {.Column = c, .Start = slot, .End = slot + _slotMinutes,
                             .Rect = New Rect(left, 2 * HeaderHeight + (slot - _timeStart) / _slotMinutes * SlotHeight, ColumnWidth, SlotHeight), .Canvas = NewCanvas()}
                         RaiseEvent AfterUserDrawnDayViewCell(Me, cell)
                         If cell.Canvas.Children.Count > 0 Then Draw(String.Format("  cell column {0} {1:00}:{2:00}", c, slot \ 60, slot Mod 60), cell.Canvas)
@@ -494,10 +494,9 @@ Namespace Dbi.SLControl.dbiCalendar
         End Function
 
         Private Sub DrawHeader(day As Date, resource As Object, text As String, rect As Rect, label As String)
-            Dim before As New BeforeUserDrawnDayHeaderEventArgs With {.Date = day, .Text = text,
-                .Location = TryCast(resource, dbiLocationItem), .Contact = TryCast(resource, dbiContactItem)}
+            Dim before As New BeforeUserDrawnDayHeaderEventArgs With {.Date = day, .Text = text, .Location = TryCast(resource, dbiLocationItem)}
             RaiseEvent BeforeUserDrawnDayHeader(Me, before)
-            Dim after As New AfterUserDrawnDayHeaderEventArgs With {.Date = day, .Location = before.Location, .Contact = before.Contact, .Rect = rect, .Canvas = NewCanvas()}
+            Dim after As New AfterUserDrawnDayHeaderEventArgs With {.Location = before.Location, .Rect = rect, .Canvas = NewCanvas()}
             RaiseEvent AfterUserDrawnDayHeader(Me, after)
             Draw(label & ": """ & before.Text & """" & If(before.PaintBackground, "", " (no background)"), after.Canvas)
         End Sub
@@ -614,7 +613,7 @@ Namespace Dbi.SLControl.dbiCalendar
         Public Function SelectTime(column As Integer, startMinute As Integer, endMinute As Integer, Optional day As Date? = Nothing) As String
             Dim onDay As Date = If(day, If(DayDates().Contains(_date.Date), _date.Date, DayDates()(0)))
             If AreDaySlotsLocked Then Return "the day slots are locked"
-            Dim before As New BeforeTimeSelectEventArgs With {.Start = startMinute, .End = endMinute, .Column = column + 1}
+            Dim before As New BeforeTimeSelectEventArgs With {.Start = startMinute, .End = endMinute}
             RaiseEvent BeforeTimeSelect(Me, before)
             If Not before.AllowSelect Then Return "selection refused"
             selection = (onDay, column, startMinute, endMinute)
@@ -632,9 +631,7 @@ Namespace Dbi.SLControl.dbiCalendar
             Dim resource As Object = ColumnResources()(range.Column)
             If TypeOf resource Is dbiLocationItem Then item.Locations.Add(DirectCast(resource, dbiLocationItem))
             If TypeOf resource Is dbiContactItem Then item.Contacts.Add(DirectCast(resource, dbiContactItem))
-            Dim before As New BeforeAppointmentAddEventArgs With {.Appointment = item}
-            RaiseEvent BeforeAppointmentAdd(Me, before)
-            If Not before.AllowAdd Then Return "add refused"
+            RaiseEvent BeforeAppointmentAdd(Me, New BeforeAppointmentAddEventArgs With {.Appointment = item})
             _appointments.Add(item)
             selected = item
             Return "added appointment " & _appointments.IndexOf(item)

@@ -56,11 +56,11 @@ Namespace dbiCalendarSLDB
                 Dim document As New XElement("calendar",
                     New XElement("locations", locations.Select(Function(l) New XElement("location", Values(l, "Title", "Address", "Address2", "City", "State", "EntryID", "CalendarBackground", "TitleForeground")))),
                     New XElement("contacts", contacts.Select(Function(c) New XElement("contact", Values(c, "FirstName", "LastName", "Title", "Address", "City", "State", "CompanyName", "EntryID", "CalendarBackground", "TitleForeground")))),
-                    New XElement("tasks", tasks.Select(Function(t) New XElement("task", Values(t, "Subject", "EntryID")))),
+                    New XElement("tasks", tasks.Select(Function(t) New XElement("task", Values(t, "Subject")))),
                     New XElement("customAreas", calendar.CustomAreas.Select(Function(a) New XElement("customArea", Values(a, "Start", "End", "Background", "DeadZone", "Daily"),
                         If(a.Location Is Nothing, Nothing, New XAttribute("location", locations.IndexOf(a.Location)))))),
                     New XElement("appointments", calendar.Appointments.Select(Function(a) New XElement("appointment",
-                        Values(a, "Start", "End", "Text", "Location", "Tag", "Locked", "ReadOnly", "AllDayEvent", "IsRecurring", "Image1", "Image2", "Image3", "EntryID"),
+                        Values(a, "Start", "End", "Text", "Location", "Tag", "Locked", "ReadOnly", "AllDayEvent", "IsRecurring", "Image1", "Image2", "Image3"),
                         a.Locations.Select(Function(l) New XElement("location", locations.IndexOf(l))),
                         a.Contacts.Select(Function(c) New XElement("contact", contacts.IndexOf(c))),
                         a.Tasks.Select(Function(t) New XElement("task", tasks.IndexOf(t)))))))

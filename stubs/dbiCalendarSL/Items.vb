@@ -29,8 +29,6 @@ Namespace Dbi.SLControl.dbiCalendar
 
     Public Enum enumNavigationButton
         Previous = 0
-        LeftArrow = 0
-        vs_PreviousButton = 0
         [Next] = 1
         RightArrow = 1
         vs_NextButton = 1
@@ -46,7 +44,6 @@ Namespace Dbi.SLControl.dbiCalendar
     Public Enum enumGroupType
         [Single]
         Location
-        Contact
     End Enum
 
     Public Enum enumPrintReportType
@@ -120,7 +117,6 @@ Namespace Dbi.SLControl.dbiCalendar
             Me.Subject = subject
         End Sub
         Public Property Subject As String = ""
-        Public Property EntryID As String = ""
         Public Overrides Function ToString() As String
             Return Subject
         End Function
@@ -254,7 +250,6 @@ Namespace Dbi.SLControl.dbiCalendar
                 SetField(_image3, value)
             End Set
         End Property
-        Public Property EntryID As String = ""
         Public ReadOnly Property Locations As New dbiLocationItemCollection
         Public ReadOnly Property Contacts As New dbiContactItemCollection
         Public ReadOnly Property Tasks As New dbiTaskItemCollection
@@ -263,7 +258,7 @@ Namespace Dbi.SLControl.dbiCalendar
         Friend Function Snapshot() As dbiAppointmentItem
             Dim copy As New dbiAppointmentItem(_start, _end, _text) With {
                 ._location = _location, ._tag = _tag, ._locked = _locked, ._readOnly = _readOnly, ._allDayEvent = _allDayEvent,
-                ._isRecurring = _isRecurring, ._image1 = _image1, ._image2 = _image2, ._image3 = _image3, .EntryID = EntryID}
+                ._isRecurring = _isRecurring, ._image1 = _image1, ._image2 = _image2, ._image3 = _image3}
             copy.CopyFrom(Me)
             Return copy
         End Function
@@ -369,7 +364,6 @@ Namespace Dbi.SLControl.dbiCalendar
         Inherits EventArgs
         Public Property Start As Integer
         Public Property [End] As Integer
-        Public Property Column As Integer
         Public Property AllowSelect As Boolean = True
     End Class
 
@@ -384,7 +378,6 @@ Namespace Dbi.SLControl.dbiCalendar
     Public Class BeforeAppointmentAddEventArgs
         Inherits EventArgs
         Public Property Appointment As dbiAppointmentItem
-        Public Property AllowAdd As Boolean = True
     End Class
 
     Public Class BeforeAppointmentChangeEventArgs
@@ -437,7 +430,6 @@ Namespace Dbi.SLControl.dbiCalendar
         Public Property Text As String
         Public Property PaintAppointment As Boolean = True
         Public Property Foreground As Brush
-        Public Property Background As Brush
     End Class
 
     Public Class AfterUserDrawnAppointmentEventArgs
@@ -451,21 +443,17 @@ Namespace Dbi.SLControl.dbiCalendar
         Public Property [Date] As Date
         ''' <summary>Nothing on the date header; the column's location on a location header.</summary>
         Public Property Location As dbiLocationItem
-        Public Property Contact As dbiContactItem
         Public Property Text As String
         Public Property PaintBackground As Boolean = True
     End Class
 
     Public Class AfterUserDrawnDayHeaderEventArgs
         Inherits DrawEventArgs
-        Public Property [Date] As Date
         Public Property Location As dbiLocationItem
-        Public Property Contact As dbiContactItem
     End Class
 
     Public Class AfterUserDrawnDayViewCellEventArgs
         Inherits DrawEventArgs
-        Public Property [Date] As Date
         ''' <summary>0-based.</summary>
         Public Property Column As Integer
         ''' <summary>Minutes from midnight.</summary>
