@@ -16,8 +16,8 @@ Public Class Installer
     Public ReadOnly RegistryPath As String
     Public Program As Process
 
-    Public Sub New(toolBoxTab As String, Optional registryPath As String = Nothing, Optional infoXml As String = Nothing)
-        Folder = Path.Combine(Path.GetTempPath(), "evteRen-" & Guid.NewGuid().ToString("N"), "ZALVEVIKTech", "Product")
+    Public Sub New(toolBoxTab As String, Optional registryPath As String = Nothing, Optional infoXml As String = Nothing, Optional vendorFolder As String = "ZALVEVIKTech")
+        Folder = Path.Combine(Path.GetTempPath(), "evteRen-" & Guid.NewGuid().ToString("N"), vendorFolder, "Product")
         Me.RegistryPath = If(registryPath, Path.Combine(Folder, "registry"))
         Dim here As String = AppDomain.CurrentDomain.BaseDirectory
         Directory.CreateDirectory(BinFolder)

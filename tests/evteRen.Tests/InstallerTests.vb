@@ -9,13 +9,16 @@ Public Class InstallerTests
         Return Installer.WaitFor(Function() Installer.Windows("^Complete$").Length > 0)
     End Function
 
-    <Fact>
-    Public Sub DotNetProductRegistersEveryVisualStudioAndItsHelp()
-        Using run As New Installer("StudioControlsNET")
+    <Theory>
+    <InlineData("ZALVEVIKTech")>
+    <InlineData("Vendor")>
+    Public Sub DotNetProductRegistersEveryVisualStudioAndItsHelp(vendorFolder As String)
+        Using run As New Installer("StudioControlsNET", vendorFolder:=vendorFolder)
             run.Start()
             Assert.True(Finished())
             Assert.Single(Installer.Windows("^Studio Controls for .NET Install$"))
-            Dim cut As String = run.BinFolder.Substring(0, run.BinFolder.LastIndexOf("ZALVEVIKTech") + 8)
+            ' The base folder ends in "ZALVEVIK" under a ZALVEVIKTech folder, else it is the first 7 characters.
+            Dim cut As String = If(vendorFolder = "Vendor", run.BinFolder.Substring(0, 7), run.BinFolder.Substring(0, run.BinFolder.IndexOf("ZALVEVIKTech")) & "ZALVEVIK")
             For Each version As String In Versions
                 Assert.Equal(run.BinFolder & "\", run.HklmDefault(String.Format(NetKey, version, "StudioControlsNET")))
                 Assert.Equal(cut & "zalvevikBaseAssemblies\", run.HklmDefault(String.Format(NetKey, version, "zalvevik BaseAssemblies")))
