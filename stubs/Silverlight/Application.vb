@@ -36,7 +36,6 @@ Namespace System.Windows
 
     Public Class Application
         Private Shared _current As Application
-        Private _rootVisual As UIElement
 
         Public Sub New()
             _current = Me
@@ -58,13 +57,6 @@ Namespace System.Windows
         Public Property Resources As New ResourceDictionary
 
         Public Property RootVisual As UIElement
-            Get
-                Return _rootVisual
-            End Get
-            Set(value As UIElement)
-                _rootVisual = value
-            End Set
-        End Property
 
         ''' <summary>Reads the XAML at "/Assembly;component/Path" into the given object.</summary>
         Public Shared Sub LoadComponent(component As Object, resourceLocator As Uri)
@@ -87,13 +79,13 @@ Namespace System.Windows
             If owner Is Nothing Then owner = Assembly.Load(assemblyName)
             Dim name As String = owner.GetManifestResourceNames().FirstOrDefault(Function(n) n.Equals(path, StringComparison.OrdinalIgnoreCase))
             If name Is Nothing Then Return Nothing
-            Return New StreamResourceInfo(owner.GetManifestResourceStream(name), Nothing)
+            Return New StreamResourceInfo(owner.GetManifestResourceStream(name))
         End Function
 
         ''' <summary>The plug-in starts the application: Startup, then the root visual is shown.</summary>
         Friend Sub Start()
             Guard(Sub() RaiseEvent Startup(Me, New StartupEventArgs))
-            Dim root As FrameworkElement = TryCast(_rootVisual, FrameworkElement)
+            Dim root As FrameworkElement = TryCast(RootVisual, FrameworkElement)
             root?.EnterShownTree()
         End Sub
 
@@ -163,22 +155,17 @@ End Namespace
 
 Namespace System.Windows.Threading
 
-    Public Class DispatcherOperation
-    End Class
-
     ''' <summary>Queues work; the host runs it after each thing it does.</summary>
     Public Class Dispatcher
         Private ReadOnly queue As New Queue(Of Action)
 
-        Public Function BeginInvoke(a As Action) As DispatcherOperation
+        Public Sub BeginInvoke(a As Action)
             queue.Enqueue(a)
-            Return New DispatcherOperation
-        End Function
+        End Sub
 
-        Public Function BeginInvoke(d As [Delegate], ParamArray args As Object()) As DispatcherOperation
+        Public Sub BeginInvoke(d As [Delegate], ParamArray args As Object())
             queue.Enqueue(Sub() d.DynamicInvoke(args))
-            Return New DispatcherOperation
-        End Function
+        End Sub
 
         Friend Sub RunQueued()
             Do While queue.Count > 0
@@ -214,12 +201,10 @@ End Namespace
 Namespace System.Windows.Resources
 
     Public Class StreamResourceInfo
-        Public Sub New(stream As Stream, contentType As String)
+        Public Sub New(stream As Stream)
             Me.Stream = stream
-            Me.ContentType = contentType
         End Sub
         Public ReadOnly Property Stream As Stream
-        Public ReadOnly Property ContentType As String
     End Class
 
 End Namespace
@@ -240,7 +225,6 @@ Namespace System.Windows.Input
             Me.Key = key
         End Sub
         Public ReadOnly Property Key As Key
-        Public Property Handled As Boolean
     End Class
 
     Public Class MouseButtonEventArgs
@@ -249,7 +233,6 @@ Namespace System.Windows.Input
             Me.ClickCount = clickCount
         End Sub
         Public ReadOnly Property ClickCount As Integer
-        Public Property Handled As Boolean
     End Class
 
 End Namespace

@@ -11,12 +11,6 @@ Namespace System.Windows
 
     Public Class RoutedPropertyChangedEventArgs(Of T)
         Inherits RoutedEventArgs
-        Public Sub New(oldValue As T, newValue As T)
-            Me.OldValue = oldValue
-            Me.NewValue = newValue
-        End Sub
-        Public ReadOnly Property OldValue As T
-        Public ReadOnly Property NewValue As T
     End Class
 
 End Namespace
@@ -33,7 +27,7 @@ Namespace System.Windows.Controls.Primitives
         End Sub
 
         Friend Sub RaiseClick()
-            RaiseEvent Click(Me, New RoutedEventArgs With {.OriginalSource = Me})
+            RaiseEvent Click(Me, New RoutedEventArgs)
         End Sub
     End Class
 
@@ -52,7 +46,7 @@ Namespace System.Windows.Controls.Primitives
                 If Nullable.Equals(_isChecked, value) Then Return
                 _isChecked = value
                 OnChanged("IsChecked")
-                Dim args As New RoutedEventArgs With {.OriginalSource = Me}
+                Dim args As New RoutedEventArgs
                 If value = True Then
                     OnBecameChecked()
                     RaiseEvent Checked(Me, args)
@@ -79,12 +73,6 @@ Namespace System.Windows.Controls
 
     Public Class SelectionChangedEventArgs
         Inherits RoutedEventArgs
-        Public Sub New(removedItems As IList, addedItems As IList)
-            Me.RemovedItems = removedItems
-            Me.AddedItems = addedItems
-        End Sub
-        Public ReadOnly Property RemovedItems As IList
-        Public ReadOnly Property AddedItems As IList
     End Class
 
     Public Class Button
@@ -230,11 +218,10 @@ Namespace System.Windows.Controls
             End Get
             Set(value As Integer)
                 If value = _selectedIndex Then Return
-                Dim removed As Object = SelectedItem
                 _selectedIndex = value
                 OnChanged("SelectedIndex")
                 OnChanged("SelectedItem")
-                RaiseEvent SelectionChanged(Me, New SelectionChangedEventArgs(If(removed Is Nothing, {}, {removed}), If(SelectedItem Is Nothing, {}, {SelectedItem})))
+                RaiseEvent SelectionChanged(Me, New SelectionChangedEventArgs)
             End Set
         End Property
 
@@ -319,10 +306,9 @@ Namespace System.Windows.Controls
             End Get
             Set(value As Date?)
                 If Nullable.Equals(_selectedDate, value) Then Return
-                Dim old As Date? = _selectedDate
                 _selectedDate = value
                 OnChanged("SelectedDate")
-                RaiseEvent SelectedDateChanged(Me, New SelectionChangedEventArgs(If(old.HasValue, {old.Value}, {}), If(value.HasValue, {value.Value}, {})))
+                RaiseEvent SelectedDateChanged(Me, New SelectionChangedEventArgs)
             End Set
         End Property
 
@@ -349,10 +335,9 @@ Namespace System.Windows.Controls
             End Get
             Set(value As Date?)
                 If Nullable.Equals(_value, value) Then Return
-                Dim old As Date? = _value
                 _value = value
                 OnChanged("Value")
-                RaiseEvent ValueChanged(Me, New RoutedPropertyChangedEventArgs(Of Date?)(old, value))
+                RaiseEvent ValueChanged(Me, New RoutedPropertyChangedEventArgs(Of Date?))
             End Set
         End Property
     End Class

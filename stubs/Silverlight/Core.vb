@@ -24,14 +24,10 @@ Namespace System.Windows
     Public Delegate Sub RoutedEventHandler(sender As Object, e As RoutedEventArgs)
 
     Public Class DependencyPropertyChangedEventArgs
-        Public Sub New([property] As DependencyProperty, oldValue As Object, newValue As Object)
+        Public Sub New([property] As DependencyProperty)
             Me.Property = [property]
-            Me.OldValue = oldValue
-            Me.NewValue = newValue
         End Sub
         Public ReadOnly Property [Property] As DependencyProperty
-        Public ReadOnly Property OldValue As Object
-        Public ReadOnly Property NewValue As Object
     End Class
 
     Public Class PropertyMetadata
@@ -52,12 +48,9 @@ Namespace System.Windows
         Private Sub New()
         End Sub
         Public Shared Function Register(name As String, propertyType As Type, ownerType As Type, typeMetadata As PropertyMetadata) As DependencyProperty
-            Return New DependencyProperty With {.Name = name, .PropertyType = propertyType, .OwnerType = ownerType,
-                                                .Metadata = If(typeMetadata, New PropertyMetadata(Nothing))}
+            Return New DependencyProperty With {.Name = name, .Metadata = If(typeMetadata, New PropertyMetadata(Nothing))}
         End Function
         Friend Property Name As String
-        Friend Property PropertyType As Type
-        Friend Property OwnerType As Type
         Friend Property Metadata As PropertyMetadata
     End Class
 
@@ -79,7 +72,7 @@ Namespace System.Windows
             Dim old As Object = GetValue(dp)
             values(dp) = value
             If Equals(old, value) Then Return
-            dp.Metadata.PropertyChangedCallback?.Invoke(Me, New DependencyPropertyChangedEventArgs(dp, old, value))
+            dp.Metadata.PropertyChangedCallback?.Invoke(Me, New DependencyPropertyChangedEventArgs(dp))
             OnChanged(dp.Name)
         End Sub
 
@@ -108,7 +101,6 @@ Namespace System.Windows
 
     Public Class RoutedEventArgs
         Inherits EventArgs
-        Public Property OriginalSource As Object
     End Class
 
     Public Enum Visibility
@@ -172,7 +164,6 @@ Namespace System.Windows
         Public Overrides Function ConvertFrom(context As ITypeDescriptorContext, culture As CultureInfo, value As Object) As Object
             Dim parts As Double() = CStr(value).Split(","c).Select(Function(p) Double.Parse(p, CultureInfo.InvariantCulture)).ToArray()
             If parts.Length = 1 Then Return New Thickness(parts(0))
-            If parts.Length = 2 Then Return New Thickness(parts(0), parts(1), parts(0), parts(1))
             Return New Thickness(parts(0), parts(1), parts(2), parts(3))
         End Function
     End Class
@@ -225,19 +216,6 @@ Namespace System.Windows
         Public ReadOnly Property Top As Double
         Public ReadOnly Property Width As Double
         Public ReadOnly Property Height As Double
-        Public ReadOnly Property Right As Double
-            Get
-                Return Left + Width
-            End Get
-        End Property
-        Public ReadOnly Property Bottom As Double
-            Get
-                Return Top + Height
-            End Get
-        End Property
-        Public Overrides Function ToString() As String
-            Return String.Format(CultureInfo.InvariantCulture, "{0},{1} {2}x{3}", Left, Top, Width, Height)
-        End Function
     End Structure
 
 End Namespace

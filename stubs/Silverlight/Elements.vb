@@ -157,7 +157,7 @@ Namespace System.Windows
             IsShown = True
             If Not IsLoaded Then
                 IsLoaded = True
-                Application.Guard(Sub() RaiseEvent Loaded(Me, New RoutedEventArgs With {.OriginalSource = Me}))
+                Application.Guard(Sub() RaiseEvent Loaded(Me, New RoutedEventArgs))
             End If
             For Each child As FrameworkElement In LogicalChildren().ToList()
                 If child.ParentElement Is Me OrElse child.ParentElement Is Nothing Then child.EnterShownTree()
@@ -235,7 +235,7 @@ Namespace System.Windows.Controls
         Public Function Focus() As Boolean
             If FocusedElement Is Me Then Return True
             FocusedElement = Me
-            Dim args As New RoutedEventArgs With {.OriginalSource = Me}
+            Dim args As New RoutedEventArgs
             Dim element As FrameworkElement = Me
             Do Until element Is Nothing OrElse FocusedElement IsNot Me
                 element.RaiseGotFocus(args)

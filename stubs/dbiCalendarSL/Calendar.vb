@@ -435,10 +435,6 @@ Namespace Dbi.SLControl.dbiCalendar
             drawing.Add((line, canvas))
         End Sub
 
-        Private Function NewCanvas() As Canvas
-            Return New Canvas
-        End Function
-
         ''' <summary>Raises the draw events of the current view and keeps what they give.</summary>
         Private Sub Redraw()
             dirty = False
@@ -473,7 +469,7 @@ Namespace Dbi.SLControl.dbiCalendar
                     End If
                     For slot As Integer = _timeStart To _timeEnd - 1 Step _slotMinutes
                         Dim cell As New AfterUserDrawnDayViewCellEventArgs With {.Column = c, .Start = slot, .End = slot + _slotMinutes,
-                            .Rect = New Rect(left, 2 * HeaderHeight + (slot - _timeStart) / _slotMinutes * SlotHeight, ColumnWidth, SlotHeight), .Canvas = NewCanvas()}
+                            .Rect = New Rect(left, 2 * HeaderHeight + (slot - _timeStart) / _slotMinutes * SlotHeight, ColumnWidth, SlotHeight), .Canvas = New Canvas}
                         RaiseEvent AfterUserDrawnDayViewCell(Me, cell)
                         If cell.Canvas.Children.Count > 0 Then Draw(String.Format("  cell column {0} {1:00}:{2:00}", c, slot \ 60, slot Mod 60), cell.Canvas)
                     Next
@@ -496,7 +492,7 @@ Namespace Dbi.SLControl.dbiCalendar
         Private Sub DrawHeader(day As Date, resource As Object, text As String, rect As Rect, label As String)
             Dim before As New BeforeUserDrawnDayHeaderEventArgs With {.Date = day, .Text = text, .Location = TryCast(resource, dbiLocationItem)}
             RaiseEvent BeforeUserDrawnDayHeader(Me, before)
-            Dim after As New AfterUserDrawnDayHeaderEventArgs With {.Location = before.Location, .Rect = rect, .Canvas = NewCanvas()}
+            Dim after As New AfterUserDrawnDayHeaderEventArgs With {.Location = before.Location, .Rect = rect, .Canvas = New Canvas}
             RaiseEvent AfterUserDrawnDayHeader(Me, after)
             Draw(label & ": """ & before.Text & """" & If(before.PaintBackground, "", " (no background)"), after.Canvas)
         End Sub
@@ -504,7 +500,7 @@ Namespace Dbi.SLControl.dbiCalendar
         Private Sub DrawAppointment(appointment As dbiAppointmentItem, where As String, rect As Rect)
             Dim before As New BeforeUserDrawnAppointmentEventArgs With {.Appointment = appointment, .Text = appointment.Text}
             RaiseEvent BeforeUserDrawnAppointment(Me, before)
-            Dim after As New AfterUserDrawnAppointmentEventArgs With {.Appointment = appointment, .Rect = rect, .Canvas = NewCanvas(), .Selected = appointment Is selected}
+            Dim after As New AfterUserDrawnAppointmentEventArgs With {.Appointment = appointment, .Rect = rect, .Canvas = New Canvas, .Selected = appointment Is selected}
             RaiseEvent AfterUserDrawnAppointment(Me, after)
             Dim text As New StringBuilder(String.Format("  appointment {0}: {1:yyyy-MM-dd HH:mm}-{2:HH:mm}{3}", _appointments.IndexOf(appointment), appointment.Start, appointment.End, If(where = "", "", " " & where)))
             If before.PaintAppointment Then
@@ -541,7 +537,7 @@ Namespace Dbi.SLControl.dbiCalendar
                 Dim resource As Object = columns(c)
                 For Each day As Date In dates
                     Dim index As Integer = (day - FirstMonday(dates(0))).Days
-                    Dim cell As New AfterUserDrawnDateEventArgs With {.Date = day, .Canvas = NewCanvas(),
+                    Dim cell As New AfterUserDrawnDateEventArgs With {.Date = day, .Canvas = New Canvas,
                         .Rect = New Rect(c * 7 * width + (index Mod 7) * width, HeaderHeight + (index \ 7) * DateCellHeight, width, DateCellHeight)}
                     RaiseEvent AfterUserDrawnDate(Me, cell)
                     Draw(String.Format("  date {0:yyyy-MM-dd ddd}{1}{2}", day, If(WeekendDays.Contains(day.DayOfWeek), " (weekend)", ""),
