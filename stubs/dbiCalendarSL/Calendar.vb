@@ -1,7 +1,7 @@
 ' Stand-in for the calendar control the samples use (assembly dbiCalendarSL), which cannot be had.
 ' A small working replacement written from its callers, on the Silverlight stand-in: it keeps the
-' calendar's state, and a change of view, range or data (or Invalidate) redraws it: it raises the
-' draw events the samples handle, with arguments computed from its state and fixed sizes (there is
+' calendar's state, and after a change of view, range or data (or Invalidate) the next look at it
+' redraws it: it raises the draw events the samples handle, with arguments computed from its state and fixed sizes (there is
 ' no layout engine), and keeps what the handlers put on each canvas. Render gives the drawing as
 ' text, the gesture methods do what the user's mouse would, and Print writes the report to the
 ' standard output (the printer is a stand-in).
@@ -359,10 +359,9 @@ Namespace Dbi.SLControl.dbiCalendar
             Invalidate()
         End Sub
 
+        ''' <summary>The next look at the calendar (Render, Press) redraws it first.</summary>
         Public Sub Invalidate()
-            If dirty Then Return
             dirty = True
-            Deployment.Current.Dispatcher.BeginInvoke(Sub() If dirty Then Redraw())
         End Sub
 
         Public Sub SetScrollToTime(time As Date)
