@@ -1,10 +1,10 @@
 ' Stand-in for the calendar control the samples use (assembly dbiCalendarSL), which cannot be had.
 ' A small working replacement written from its callers, on the Silverlight stand-in: it keeps the
 ' calendar's state, and after a change of view, range or data (or Invalidate) the next look at it
-' redraws it: it raises the draw events the samples handle, with arguments computed from its state and fixed sizes (there is
-' no layout engine), and keeps what the handlers put on each canvas. Render gives the drawing as
-' text, the gesture methods do what the user's mouse would, and Print writes the report to the
-' standard output (the printer is a stand-in).
+' redraws it: it raises the draw events the samples handle, with arguments computed from its state
+' and fixed sizes (there is no layout engine), and keeps what the handlers put on each canvas.
+' Render gives the drawing as text, the gesture methods do what the user's mouse would, and Print
+' writes the report to the standard output (the printer is a stand-in).
 Imports System.Collections.ObjectModel
 Imports System.Collections.Specialized
 Imports System.ComponentModel
