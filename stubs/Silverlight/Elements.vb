@@ -333,27 +333,15 @@ Namespace System.Windows.Controls
         Public ReadOnly Property RowDefinitions As New Collection(Of RowDefinition)
         Public ReadOnly Property ColumnDefinitions As New Collection(Of ColumnDefinition)
 
-        Public Shared Function GetRow(element As FrameworkElement) As Integer
-            Return element.GetAttached(Of Integer)("Grid.Row")
-        End Function
         Public Shared Sub SetRow(element As FrameworkElement, value As Integer)
             element.Attached("Grid.Row") = value
         End Sub
-        Public Shared Function GetColumn(element As FrameworkElement) As Integer
-            Return element.GetAttached(Of Integer)("Grid.Column")
-        End Function
         Public Shared Sub SetColumn(element As FrameworkElement, value As Integer)
             element.Attached("Grid.Column") = value
         End Sub
-        Public Shared Function GetRowSpan(element As FrameworkElement) As Integer
-            Return element.GetAttached(Of Integer)("Grid.RowSpan")
-        End Function
         Public Shared Sub SetRowSpan(element As FrameworkElement, value As Integer)
             element.Attached("Grid.RowSpan") = value
         End Sub
-        Public Shared Function GetColumnSpan(element As FrameworkElement) As Integer
-            Return element.GetAttached(Of Integer)("Grid.ColumnSpan")
-        End Function
         Public Shared Sub SetColumnSpan(element As FrameworkElement, value As Integer)
             element.Attached("Grid.ColumnSpan") = value
         End Sub
