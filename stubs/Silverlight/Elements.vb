@@ -255,8 +255,11 @@ Namespace System.Windows.Controls
                 Return _content
             End Get
             Set(value As Object)
+                If Equals(_content, value) Then Return
                 Release(_content)
-                If SetField(_content, value, "Content") Then Adopt(value)
+                _content = value
+                OnChanged("Content")
+                Adopt(value)
             End Set
         End Property
 
@@ -265,25 +268,8 @@ Namespace System.Windows.Controls
         End Function
     End Class
 
-    <ContentProperty("Content")>
     Public Class UserControl
-        Inherits Control
-
-        Private _content As UIElement
-        Public Property Content As UIElement
-            Get
-                Return _content
-            End Get
-            Set(value As UIElement)
-                Release(_content)
-                _content = value
-                Adopt(value)
-            End Set
-        End Property
-
-        Friend Overrides Function LogicalChildren() As IEnumerable(Of FrameworkElement)
-            Return If(TypeOf _content Is FrameworkElement, {DirectCast(_content, FrameworkElement)}, MyBase.LogicalChildren())
-        End Function
+        Inherits ContentControl
     End Class
 
     ''' <summary>Children of a panel; adding one makes the panel its parent.</summary>
