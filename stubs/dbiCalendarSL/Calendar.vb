@@ -502,13 +502,10 @@ Namespace Dbi.SLControl.dbiCalendar
             Dim after As New AfterUserDrawnAppointmentEventArgs With {.Appointment = appointment, .Rect = rect, .Canvas = New Canvas, .Selected = appointment Is selected}
             RaiseEvent AfterUserDrawnAppointment(Me, after)
             Dim text As New StringBuilder(String.Format("  appointment {0}: {1:yyyy-MM-dd HH:mm}-{2:HH:mm}{3}", _appointments.IndexOf(appointment), appointment.Start, appointment.End, If(where = "", "", " " & where)))
-            If before.PaintAppointment Then
-                If _appInfoDisplayTime AndAlso _viewType = enumViewType.Day Then text.AppendFormat(" {0:HH:mm}-{1:HH:mm}", appointment.Start, appointment.End)
-                text.Append(" """ & before.Text.Replace(vbCrLf, " / ").Replace(vbLf, " / ") & """")
-                If before.Foreground IsNot Nothing Then text.Append(" foreground " & before.Foreground.ToString())
-            Else
-                text.Append(" (user drawn)")
-            End If
+            If Not before.PaintAppointment Then text.Append(" (user drawn)")
+            If _appInfoDisplayTime Then text.AppendFormat(" {0:HH:mm}-{1:HH:mm}", appointment.Start, appointment.End)
+            If before.Text <> "" Then text.Append(" """ & before.Text.Replace(vbCrLf, " / ").Replace(vbLf, " / ") & """")
+            If before.Foreground IsNot Nothing Then text.Append(" foreground " & before.Foreground.ToString())
             Dim imageCount As Integer = Images.Count
             Dim shownImages As Integer() = {appointment.Image1, appointment.Image2, appointment.Image3}.Where(Function(i) i >= 0 AndAlso i < imageCount).ToArray()
             If shownImages.Length > 0 Then text.Append(" [images " & String.Join(",", shownImages) & "]")

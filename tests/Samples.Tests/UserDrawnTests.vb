@@ -79,9 +79,14 @@ Public Class UserDrawnTests
         Assert.Contains("column 1 (user drawn) (selected)" & Environment.NewLine & "    [", shown)
         Assert.DoesNotContain("TextBlock ""Weekly Accounting Meeting"" at 160,", shown)
         Assert.Equal(5, CountOf(shown, "AppointmentEdit.png"))
+        ' Week view from this week's Monday, so that today's bookings show even on a Sunday.
+        calendar.Date = Date.Today.AddDays(-((Date.Today.DayOfWeek + 6) Mod 7))
+        plugin.Send("click calendarByWeek")
+        Dim booking As String = "appointment 0: " & Date.Today.ToString("yyyy-MM-dd ") & "08:00-09:00 "
+        Assert.Contains(booking & "(user drawn) ""Weekly Accounting Meeting"" foreground #FF000000" & Environment.NewLine, Show())
         plugin.Send("uncheck CheckBoxUDAppointments")
         shown = Show()
-        Assert.Contains("column 0 08:00-09:00 ""Weekly Accounting Meeting""", shown)
+        Assert.Contains(booking & "08:00-09:00 ""Weekly Accounting Meeting""" & Environment.NewLine, shown)
         Assert.DoesNotContain("Rectangle", shown)
     End Sub
 
