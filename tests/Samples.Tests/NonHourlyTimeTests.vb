@@ -71,19 +71,13 @@ Public Class NonHourlyTimeTests
         Assert.Contains("change refused", plugin.Send("cal DbiCalendarSL1 move " & index & " 09:32 09:48"))
         Assert.Contains("change refused", plugin.Send("cal DbiCalendarSL1 move " & index & " 07:00 07:08"))
         Assert.Equal(Date.Today.AddMinutes(444), booking.Start)
-        plugin.Send("cal DbiCalendarSL1 move " & index & " 09:40 09:48 1", "type TextBoxConfirmationNumber 1111", "click OKButton")
+        Dim denied As String = plugin.Send("cal DbiCalendarSL1 move " & index & " 08:20 08:28 1", "type TextBoxConfirmationNumber 1111", "click OKButton")
+        Assert.Contains("Incorrect Confirmation Number.  Move Denied.", denied)
         Assert.Equal({Date.Today.AddMinutes(444), Date.Today.AddMinutes(452)}, {booking.Start, booking.End})
         Assert.Same(calendar.Locations(0), booking.Locations.Single())
         Dim output As String = plugin.Send("cal DbiCalendarSL1 move " & index & " 09:40 09:48", "type TextBoxConfirmationNumber " & CStr(booking.Tag), "key TextBoxConfirmationNumber Enter", "tree")
         Assert.Equal(Date.Today.AddMinutes(580), booking.Start)
         Assert.DoesNotContain("ConfirmationChallenge", output)
-    End Sub
-
-    <Fact>
-    Public Sub AWrongNumberShowsMoveDenied()
-        Dim index As Integer = Book("Al Li")
-        Dim output As String = plugin.Send("cal DbiCalendarSL1 move " & index & " 09:40 09:48", "type TextBoxConfirmationNumber 1", "click OKButton")
-        Assert.Contains("Incorrect Confirmation Number.  Move Denied.", output)
     End Sub
 
     <Fact>

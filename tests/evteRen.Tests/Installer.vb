@@ -66,9 +66,14 @@ Public Class Installer
     ''' <summary>A value of an HKLM key as Mono stores it (it writes a changed key a few seconds
     ''' later), or Nothing.</summary>
     Public Function HklmValue(key As String, name As String) As String
-        Dim file As String = Path.Combine(RegistryPath, "LocalMachine", key.ToLowerInvariant().Replace("\", "/"), "values.xml")
+        Dim file As String = ValuesFile(key)
         If Not WaitFor(Function() IO.File.Exists(file), 10) Then Return Nothing
-        Return XDocument.Load(file).Root.Elements("value").First(Function(v) v.Attribute("name").Value = name).Value
+        Return XDocument.Load(file).Root.Elements("value").FirstOrDefault(Function(v) v.Attribute("name").Value = name)?.Value
+    End Function
+
+    ''' <summary>The file in which Mono keeps the values of an HKLM key.</summary>
+    Public Function ValuesFile(key As String) As String
+        Return Path.Combine(RegistryPath, "LocalMachine", key.ToLowerInvariant().Replace("\", "/"), "values.xml")
     End Function
 
     ''' <summary>Ids of the program's visible windows (forms and controls) whose name matches.</summary>

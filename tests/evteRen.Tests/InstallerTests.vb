@@ -50,17 +50,28 @@ Public Class InstallerTests
     <Fact>
     Public Sub RunningAgainFromAnotherFolderReplacesTheKeys()
         Dim registry As String
+        Dim productKey As String = String.Format(NetKey, "v4.5.50709", "StudioControlsNET")
         Using first As New Installer("StudioControlsNET")
             first.Start()
             Assert.True(Finished())
+            first.ClickComplete("Studio Controls for .NET Install")
+            Assert.True(first.Program.WaitForExit(10000))
+            Assert.Equal(first.BinFolder & "\", first.HklmDefault(productKey))
+            ' A value that an earlier version left in the product's key.
+            Dim values As XDocument = XDocument.Load(first.ValuesFile(productKey))
+            values.Root.Add(New XElement("value", New XAttribute("name", "Old"), New XAttribute("type", "string"), "old"))
+            values.Save(first.ValuesFile(productKey))
             registry = first.RegistryPath
         End Using
         Using second As New Installer("StudioControlsNET", registry)
             second.Start()
             Assert.True(Finished())
+            second.ClickComplete("Studio Controls for .NET Install")
+            Assert.True(second.Program.WaitForExit(10000))
             For Each version As String In Versions
                 Assert.Equal(second.BinFolder & "\", second.HklmDefault(String.Format(NetKey, version, "StudioControlsNET")))
             Next
+            Assert.Null(second.HklmValue(productKey, "Old"))
         End Using
     End Sub
 
