@@ -115,7 +115,7 @@ Public Class Installer
         Do While File.Exists("/tmp/.X11-unix/X" & number)
             number += 1
         Loop
-        xvfb = Process.Start(New ProcessStartInfo("Xvfb", ":" & number & " -screen 0 1024x768x24 -nolisten tcp") With {.UseShellExecute = False})
+        xvfb = Process.Start(New ProcessStartInfo("Xvfb", ":" & number & " -screen 0 1024x768x24 -nolisten tcp -noreset") With {.UseShellExecute = False})
         AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() xvfb.Kill()
         WaitFor(Function() File.Exists("/tmp/.X11-unix/X" & number), 10)
         Return ":" & number
