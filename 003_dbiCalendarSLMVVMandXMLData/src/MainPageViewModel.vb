@@ -25,8 +25,8 @@ Public Class MainPageViewModel
 
     ''' <summary>
     ''' Like every vm* property below, this one only wraps GetValue and SetValue on its paired
-    ''' property object. That property object is created in New, so the wrappers must not be used
-    ''' before New has registered it.
+    ''' property object. That property object is created in the first New, so the wrappers must not
+    ''' be used before New has registered it.
     ''' </summary>
     Public Property vmSelectedView As enumViewType
         Get
@@ -36,7 +36,7 @@ Public Class MainPageViewModel
             SetValue(vmSelectedViewProperty, value)
         End Set
     End Property
-    Public Property vmSelectedViewProperty As DependencyProperty
+    Public Shared Property vmSelectedViewProperty As DependencyProperty
     Public Property vmViewSetting As String
         Get
             Return GetValue(vmViewSettingProperty)
@@ -45,7 +45,7 @@ Public Class MainPageViewModel
             SetValue(vmViewSettingProperty, value)
         End Set
     End Property
-    Public Property vmViewSettingProperty As DependencyProperty
+    Public Shared Property vmViewSettingProperty As DependencyProperty
     Public Property vmCalendarStart As Date
         Get
             Return GetValue(vmCalendarStartProperty)
@@ -54,7 +54,7 @@ Public Class MainPageViewModel
             SetValue(vmCalendarStartProperty, value)
         End Set
     End Property
-    Public Property vmCalendarStartProperty As DependencyProperty
+    Public Shared Property vmCalendarStartProperty As DependencyProperty
     Public Property vmCalendarEnd As Date
         Get
             Return GetValue(vmCalendarEndProperty)
@@ -63,7 +63,7 @@ Public Class MainPageViewModel
             SetValue(vmCalendarEndProperty, value)
         End Set
     End Property
-    Public Property vmCalendarEndProperty As DependencyProperty
+    Public Shared Property vmCalendarEndProperty As DependencyProperty
     Public Property vmCalendarDate As Date
         Get
             Return GetValue(vmCalendarDateProperty)
@@ -72,7 +72,7 @@ Public Class MainPageViewModel
             SetValue(vmCalendarDateProperty, value)
         End Set
     End Property
-    Public Property vmCalendarDateProperty As DependencyProperty
+    Public Shared Property vmCalendarDateProperty As DependencyProperty
     Public Property vmAppointments As dbiAppointmentItemCollection
         Get
             Return GetValue(vmAppointmentsProperty)
@@ -81,7 +81,7 @@ Public Class MainPageViewModel
             SetValue(vmAppointmentsProperty, value)
         End Set
     End Property
-    Public Property vmAppointmentsProperty As DependencyProperty
+    Public Shared Property vmAppointmentsProperty As DependencyProperty
     Public Property vmContacts As dbiContactItemCollection
         Get
             Return GetValue(vmContactsProperty)
@@ -90,7 +90,7 @@ Public Class MainPageViewModel
             SetValue(vmContactsProperty, value)
         End Set
     End Property
-    Public Property vmContactsProperty
+    Public Shared Property vmContactsProperty
     Public Property vmLocations As dbiLocationItemCollection
         Get
             Return GetValue(vmLocationsProperty)
@@ -99,7 +99,7 @@ Public Class MainPageViewModel
             SetValue(vmLocationsProperty, value)
         End Set
     End Property
-    Public Property vmLocationsProperty
+    Public Shared Property vmLocationsProperty
     Public Property vmCustomAreas As dbiCustomAreaCollection
         Get
             Return GetValue(vmCustomAreasProperty)
@@ -108,7 +108,7 @@ Public Class MainPageViewModel
             SetValue(vmCustomAreasProperty, value)
         End Set
     End Property
-    Public Property vmCustomAreasProperty
+    Public Shared Property vmCustomAreasProperty
     Public Property vmTasks As dbiTaskItemCollection
         Get
             Return GetValue(vmTasksProperty)
@@ -117,7 +117,7 @@ Public Class MainPageViewModel
             SetValue(vmTasksProperty, value)
         End Set
     End Property
-    Public Property vmTasksProperty
+    Public Shared Property vmTasksProperty
     Public Property vmDayViewColumns As Integer
         Get
             Return GetValue(vmDayViewColumnsProperty)
@@ -126,7 +126,7 @@ Public Class MainPageViewModel
             SetValue(vmDayViewColumnsProperty, value)
         End Set
     End Property
-    Public Property vmDayViewColumnsProperty
+    Public Shared Property vmDayViewColumnsProperty
     Public Property vmAllDayLabelVisibility As Visibility
         Get
             Return GetValue(vmAllDayLabelVisibilityProperty)
@@ -135,7 +135,7 @@ Public Class MainPageViewModel
             SetValue(vmAllDayLabelVisibilityProperty, value)
         End Set
     End Property
-    Public Property vmAllDayLabelVisibilityProperty
+    Public Shared Property vmAllDayLabelVisibilityProperty
     ''' <summary>
     ''' Raised by dbiCalendarPropertyChanged with the CLR property name, so any listener on this
     ''' event hears about every change made through the dependency properties.
@@ -146,7 +146,7 @@ Public Class MainPageViewModel
     End Sub
     ''' <summary>
     ''' One PropertyChangedCallback is shared by every property registered in New. It finds which
-    ''' property changed by comparing e.Property with this instance's property objects, then raises
+    ''' property changed by comparing e.Property with the class's property objects, then raises
     ''' PropertyChanged with the matching wrapper name. A property left out of this chain still
     ''' stores its value but raises no PropertyChanged.
     ''' </summary>
@@ -196,43 +196,47 @@ Public Class MainPageViewModel
     Private WithEvents myCalendarDB As dbiCalendarSLDB.dbiCalendarSLDB
     Public appSettings As IsolatedStorageSettings
     Public Sub New()
-        ' Registration sets each property's default: the first enum value for the view, "Month
-        ' View" for the view setting, the current month for the range, and empty collections for
-        ' the data.
-        vmSelectedViewProperty = DependencyProperty.Register("vmSelectedView", GetType(enumViewType), GetType(MainPageViewModel), _
-                                    New PropertyMetadata(CType(Nothing, enumViewType), AddressOf dbiCalendarPropertyChanged))
-        vmViewSettingProperty = DependencyProperty.Register("vmViewSetting", GetType(String), GetType(MainPageViewModel), _
-            New PropertyMetadata("Month View", AddressOf dbiCalendarPropertyChanged))
-        vmCalendarStartProperty = DependencyProperty.Register("vmCalendarStart", GetType(Date), GetType(MainPageViewModel), _
-                                    New PropertyMetadata(New Date(Today.Year, Today.Month, 1), AddressOf dbiCalendarPropertyChanged))
-        ' The default end is the last day of the current month, because AddMonths(1).AddDays(-1)
-        ' from the 1st lands on the month's final day, which is 30 for a 30-day month. It reads
-        ' vmCalendarStart, so it must stay after the start property is registered; the getter then
-        ' returns that property's default.
-        vmCalendarEndProperty = DependencyProperty.Register("vmCalendarEnd", GetType(Date), GetType(MainPageViewModel), _
-                                    New PropertyMetadata(New Date(vmCalendarStart.Year, vmCalendarStart.Month, vmCalendarStart.AddMonths(1).AddDays(-1).Date.Day), AddressOf dbiCalendarPropertyChanged))
-        ' Today has no time part, so the default focus date is midnight of the current day.
-        vmCalendarDateProperty = DependencyProperty.Register("vmCalendarDate", GetType(Date), GetType(MainPageViewModel), _
-                                    New PropertyMetadata(New Date(Today.ToLocalTime.Ticks), AddressOf dbiCalendarPropertyChanged))
-        vmAppointmentsProperty = DependencyProperty.Register("vmAppointments", GetType(dbiAppointmentItemCollection), GetType(MainPageViewModel), _
-                                    New PropertyMetadata(New dbiAppointmentItemCollection, AddressOf dbiCalendarPropertyChanged))
+        ' The properties are registered once, by the first instance; a page built again uses
+        ' the same ones.
+        If vmSelectedViewProperty Is Nothing Then
+            ' Registration sets each property's default: the first enum value for the view, "Month
+            ' View" for the view setting, the current month for the range, and empty collections for
+            ' the data.
+            vmSelectedViewProperty = DependencyProperty.Register("vmSelectedView", GetType(enumViewType), GetType(MainPageViewModel), _
+                                        New PropertyMetadata(CType(Nothing, enumViewType), AddressOf dbiCalendarPropertyChanged))
+            vmViewSettingProperty = DependencyProperty.Register("vmViewSetting", GetType(String), GetType(MainPageViewModel), _
+                New PropertyMetadata("Month View", AddressOf dbiCalendarPropertyChanged))
+            vmCalendarStartProperty = DependencyProperty.Register("vmCalendarStart", GetType(Date), GetType(MainPageViewModel), _
+                                        New PropertyMetadata(New Date(Today.Year, Today.Month, 1), AddressOf dbiCalendarPropertyChanged))
+            ' The default end is the last day of the current month, because AddMonths(1).AddDays(-1)
+            ' from the 1st lands on the month's final day, which is 30 for a 30-day month. It reads
+            ' vmCalendarStart, so it must stay after the start property is registered; the getter then
+            ' returns that property's default.
+            vmCalendarEndProperty = DependencyProperty.Register("vmCalendarEnd", GetType(Date), GetType(MainPageViewModel), _
+                                        New PropertyMetadata(New Date(vmCalendarStart.Year, vmCalendarStart.Month, vmCalendarStart.AddMonths(1).AddDays(-1).Date.Day), AddressOf dbiCalendarPropertyChanged))
+            ' Today has no time part, so the default focus date is midnight of the current day.
+            vmCalendarDateProperty = DependencyProperty.Register("vmCalendarDate", GetType(Date), GetType(MainPageViewModel), _
+                                        New PropertyMetadata(New Date(Today.ToLocalTime.Ticks), AddressOf dbiCalendarPropertyChanged))
+            vmAppointmentsProperty = DependencyProperty.Register("vmAppointments", GetType(dbiAppointmentItemCollection), GetType(MainPageViewModel), _
+                                        New PropertyMetadata(New dbiAppointmentItemCollection, AddressOf dbiCalendarPropertyChanged))
 
-        vmContactsProperty = DependencyProperty.Register("vmContacts", GetType(dbiContactItemCollection), GetType(MainPageViewModel), _
-                                    New PropertyMetadata(New dbiContactItemCollection, AddressOf dbiCalendarPropertyChanged))
+            vmContactsProperty = DependencyProperty.Register("vmContacts", GetType(dbiContactItemCollection), GetType(MainPageViewModel), _
+                                        New PropertyMetadata(New dbiContactItemCollection, AddressOf dbiCalendarPropertyChanged))
 
-        vmLocationsProperty = DependencyProperty.Register("vmLocations", GetType(dbiLocationItemCollection), GetType(MainPageViewModel), _
-                                    New PropertyMetadata(New dbiLocationItemCollection, AddressOf dbiCalendarPropertyChanged))
-        vmCustomAreasProperty = DependencyProperty.Register("vmCustomAreas", GetType(dbiCustomAreaCollection), GetType(MainPageViewModel), _
-                                    New PropertyMetadata(New dbiCustomAreaCollection, AddressOf dbiCalendarPropertyChanged))
+            vmLocationsProperty = DependencyProperty.Register("vmLocations", GetType(dbiLocationItemCollection), GetType(MainPageViewModel), _
+                                        New PropertyMetadata(New dbiLocationItemCollection, AddressOf dbiCalendarPropertyChanged))
+            vmCustomAreasProperty = DependencyProperty.Register("vmCustomAreas", GetType(dbiCustomAreaCollection), GetType(MainPageViewModel), _
+                                        New PropertyMetadata(New dbiCustomAreaCollection, AddressOf dbiCalendarPropertyChanged))
 
-        vmTasksProperty = DependencyProperty.Register("vmTasks", GetType(dbiTaskItemCollection), GetType(MainPageViewModel), _
-                                    New PropertyMetadata(New dbiTaskItemCollection, AddressOf dbiCalendarPropertyChanged))
-        ' A day view shows one column until updateCalendarView sets 5 for "Work Week" or 7 for
-        ' "Week".
-        vmDayViewColumnsProperty = DependencyProperty.Register("vmDayViewColumns", GetType(Integer), GetType(MainPageViewModel), _
-                                    New PropertyMetadata(1, AddressOf dbiCalendarPropertyChanged))
-        vmAllDayLabelVisibilityProperty = DependencyProperty.Register("vmAllDayLabelVisibility", GetType(Visibility), GetType(MainPageViewModel), _
-                                    New PropertyMetadata(Visibility.Collapsed, AddressOf dbiCalendarPropertyChanged))
+            vmTasksProperty = DependencyProperty.Register("vmTasks", GetType(dbiTaskItemCollection), GetType(MainPageViewModel), _
+                                        New PropertyMetadata(New dbiTaskItemCollection, AddressOf dbiCalendarPropertyChanged))
+            ' A day view shows one column until updateCalendarView sets 5 for "Work Week" or 7 for
+            ' "Week".
+            vmDayViewColumnsProperty = DependencyProperty.Register("vmDayViewColumns", GetType(Integer), GetType(MainPageViewModel), _
+                                        New PropertyMetadata(1, AddressOf dbiCalendarPropertyChanged))
+            vmAllDayLabelVisibilityProperty = DependencyProperty.Register("vmAllDayLabelVisibility", GetType(Visibility), GetType(MainPageViewModel), _
+                                        New PropertyMetadata(Visibility.Collapsed, AddressOf dbiCalendarPropertyChanged))
+        End If
 
         ' On first run, when application settings hold no keys at all, both save flags are seeded
         ' as False and written at once. The save methods later flip these same keys to True.
@@ -417,8 +421,8 @@ Public Class MainPageViewModel
     Public Sub Save2LocalStorage()
         Dim ex As Exception = Nothing
         ' The folder name is built from the month abbreviation, day and year, then a dash, then
-        ' hour and minute joined without zero padding, so 9:05 becomes "95".
-        Dim subFolder As String = "dbiCalendarSL" & Now.ToString("MMMddyyyy") & "-" & Now.Hour.ToString & Now.Minute.ToString
+        ' hour and minute with two digits each, so 9:05 becomes "0905".
+        Dim subFolder As String = "dbiCalendarSL" & Now.ToString("MMMddyyyy") & "-" & Now.Hour.ToString("00") & Now.Minute.ToString("00")
         ex = myCalendarDB.SaveAll2LocalDirectory(subFolder)
         If ex IsNot Nothing Then
             MessageBox.Show(ex.Message)

@@ -9,12 +9,18 @@ Partial Public Class zalvaFen
 
     ''' <summary>
     ''' myValue is registered as a dependency property so it can be bound from outside. Its default
-    ''' is today at midnight, taken once when the class is first initialized.
+    ''' is today at midnight, taken once when the class is first initialized. A value that a binding
+    ''' or SetValue gives it goes to the pickers through myValuePropertyChanged.
     ''' </summary>
     Private Shared ReadOnly myValueProperty As System.Windows.DependencyProperty = _
                            DependencyProperty.Register("myValue", _
                            GetType(Date), GetType(zalvaFen), _
-                           New PropertyMetadata(DateAndTime.Today))
+                           New PropertyMetadata(DateAndTime.Today, AddressOf myValuePropertyChanged))
+
+    Private Shared Sub myValuePropertyChanged(ByVal d As DependencyObject, ByVal e As DependencyPropertyChangedEventArgs)
+        Dim control As zalvaFen = CType(d, zalvaFen)
+        control.myValue = control.GetValue(myValueProperty)
+    End Sub
 
     Public Property myValue() As Date
         Get
@@ -34,7 +40,7 @@ Partial Public Class zalvaFen
 
     Public Property ucDate() As Date
         Get
-            Dim ret As Date = myDate.SelectedDate
+            Dim ret As Date = If(myDate.SelectedDate, myValue.Date)
             Return ret
         End Get
         Set(ByVal value As Date)
@@ -45,7 +51,7 @@ Partial Public Class zalvaFen
 
     Public Property ucTime() As Date
         Get
-            Dim ret As Date = myTime.Value
+            Dim ret As Date = If(myTime.Value, myValue)
             Return ret
         End Get
         Set(ByVal value As Date)
@@ -76,7 +82,7 @@ Partial Public Class zalvaFen
     ''' <summary>
     ''' This runs whenever either picker changes. The selected date at midnight plus the picker's
     ''' time of day becomes myValue, so 5 March plus 14:30 gives 5 March 14:30, and then
-    ''' myValueChanged is raised.
+    ''' myValueChanged is raised. An empty time picker keeps the time of day of myValue.
     ''' </summary>
     Public Sub setMyValue() Handles myDate.SelectedDateChanged, myTime.ValueChanged
         If (myDate.SelectedDate Is Nothing) Then
@@ -84,7 +90,7 @@ Partial Public Class zalvaFen
             ' SelectedDateChanged, so this handler re-enters before continuing.
             myDate.SelectedDate = myDate.DisplayDate
         End If
-        myValue = myDate.SelectedDate.Value.Add(myTime.Value.Value.TimeOfDay)
+        myValue = myDate.SelectedDate.Value.Add(If(myTime.Value, myValue).TimeOfDay)
         RaiseEvent myValueChanged()
     End Sub
 

@@ -322,11 +322,11 @@ Namespace System.Windows.Controls
         End Property
     End Class
 
-    ''' <summary>The time picker; it starts at today 00:00.</summary>
+    ''' <summary>The time picker; it starts with no value.</summary>
     Public Class TimePicker
         Inherits Control
 
-        Private _value As Date? = Date.Today
+        Private _value As Date?
         Public Event ValueChanged As RoutedPropertyChangedEventHandler(Of Date?)
 
         Public Property Value As Date?

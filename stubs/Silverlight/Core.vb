@@ -42,13 +42,24 @@ Namespace System.Windows
         Public ReadOnly Property PropertyChangedCallback As PropertyChangedCallback
     End Class
 
-    ''' <summary>A registered property; Register may be called again for the same name and gives a
-    ''' new, separate property.</summary>
+    ''' <summary>A registered property; a name can be registered once per owner type (a second
+    ''' Register throws).</summary>
     Public NotInheritable Class DependencyProperty
+        Private Shared ReadOnly registered As New Dictionary(Of (Type, String), DependencyProperty)
         Private Sub New()
         End Sub
         Public Shared Function Register(name As String, propertyType As Type, ownerType As Type, typeMetadata As PropertyMetadata) As DependencyProperty
-            Return New DependencyProperty With {.Name = name, .Metadata = If(typeMetadata, New PropertyMetadata(Nothing))}
+            Dim dp As New DependencyProperty With {.Name = name, .Metadata = If(typeMetadata, New PropertyMetadata(Nothing))}
+            registered.Add((ownerType, name), dp)
+            Return dp
+        End Function
+        ''' <summary>The property registered under the name for the type or a base type, or Nothing.</summary>
+        Friend Shared Function Find(type As Type, name As String) As DependencyProperty
+            Do While type IsNot Nothing
+                If registered.ContainsKey((type, name)) Then Return registered((type, name))
+                type = type.BaseType
+            Loop
+            Return Nothing
         End Function
         Friend Property Name As String
         Friend Property Metadata As PropertyMetadata

@@ -295,7 +295,13 @@ Namespace System.Windows.Data
             Next
             transferring += 1
             Try
-                targetProperty.SetValue(target, ConvertValue(current, targetProperty.PropertyType))
+                ' As in Silverlight, a dependency property gets the value through SetValue, not its setter.
+                Dim dp As DependencyProperty = DependencyProperty.Find(target.GetType(), targetProperty.Name)
+                If dp Is Nothing Then
+                    targetProperty.SetValue(target, ConvertValue(current, targetProperty.PropertyType))
+                Else
+                    target.SetValue(dp, ConvertValue(current, targetProperty.PropertyType))
+                End If
             Finally
                 transferring -= 1
             End Try

@@ -56,6 +56,14 @@ Public Class AppointmentOptionsTests
     End Sub
 
     <Fact>
+    Public Sub TheDetailWindowShowsAMoveOfItsAppointment()
+        Dim tree As String = plugin.Send("cal dbiCalendarSL1 click 0 2", "cal dbiCalendarSL1 move 0 11:00 12:45", "tree")
+        Assert.Contains("TimePicker#myTime time=11:00", tree)
+        Assert.Contains("TimePicker#myTime time=12:45", tree)
+        Assert.Equal({Date.Today.AddHours(11), Date.Today.AddHours(12.75)}, {first.Start, first.End})
+    End Sub
+
+    <Fact>
     Public Sub EditsInTheDetailWindowChangeTheAppointment()
         plugin.Send("check chkAppImages", "cal dbiCalendarSL1 click 0 2", "check RadioButton400", "check RadioButtonTask4", "select ContactsList 6", "uncheck chkBoxImage2",
                     "time UCDateTimeEnd 11:30", "time UCDateTimeStart 08:15", "type TextBoxDetails Moved", "click OKButton")

@@ -29,6 +29,8 @@ Public Class MVVMandXMLDataTests
         Dim settings As String = File.ReadAllText(Path.Combine(storage, "SilverlightIsolatedStorage", "dbiCalendarSLMVVMandXMLData", "settings.xml"))
         Assert.Contains("key=""Save2Isolated"" type=""System.Boolean"">False<", settings)
         Assert.Contains("key=""Save2Local"" type=""System.Boolean"">False<", settings)
+        ' A page built again gets a view model of its own.
+        Assert.Equal(3, DirectCast(New MainPage().DataContext, MainPageViewModel).vmAppointments.Count)
     End Sub
 
     <Fact>

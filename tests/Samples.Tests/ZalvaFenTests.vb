@@ -27,11 +27,14 @@ Public Class ZalvaFenTests
     End Sub
 
     <Fact>
-    Public Sub ClearingTheDateFallsBackToTheDisplayDate()
+    Public Sub ClearingAPickerKeepsTheValue()
         control.myValue = #7/1/2026 9:00:00 AM#
         plugin.Send("date myDate")
         Assert.Equal(#7/1/2026#, control.FindName("myDate").SelectedDate)
         Assert.Equal(#7/1/2026 9:00:00 AM#, control.myValue)
+        Assert.Contains("myTime time=09:00", plugin.Send("time myTime", "tree"))
+        Assert.Equal(#7/1/2026 9:00:00 AM#, control.myValue)
+        Assert.Equal("", plugin.Errors.ToString())
     End Sub
 
     <Fact>
@@ -44,8 +47,11 @@ Public Class ZalvaFenTests
 
     <Fact>
     Public Sub AnErrorInAHandlerIsReportedToThePageAndTheHostGoesOn()
-        plugin.Send("time myTime")
-        Assert.Contains("[page script] throw new Error(""Unhandled Error in Silverlight Application Nullable object must have a value.", plugin.Errors.ToString())
+        Dim failing As zalvaFen.zalvaFen.myValueChangedEventHandler = Sub() Throw New InvalidOperationException("No value today.")
+        AddHandler control.myValueChanged, failing
+        plugin.Send("time myTime 09:00")
+        Assert.Contains("[page script] throw new Error(""Unhandled Error in Silverlight Application No value today.", plugin.Errors.ToString())
+        RemoveHandler control.myValueChanged, failing
         plugin.Send("time myTime 10:00")
         Assert.Equal(Date.Today.AddHours(10), control.myValue)
     End Sub
