@@ -384,8 +384,10 @@ Partial Public Class MainPage
                         e.Appointment.Locations.Remove(aLocation)
                         ' False asks for the contact that was added: the first in the new
                         ' collection that is absent from the old one.
+                        ' Nothing when the new column's doctor was on the appointment already,
+                        ' and then their location is there too.
                         Dim contact As dbiContactItem = compareContacts(e.OriginalAppointment.Contacts, e.Appointment.Contacts, False)
-                        e.Appointment.Locations.Add(getLocation(contact.City, dbiCalendarSL1.Locations))
+                        If contact IsNot Nothing Then e.Appointment.Locations.Add(getLocation(contact.City, dbiCalendarSL1.Locations))
                     End If
                 Case enumAppointmentType.Location
                     ' Same pattern for the hospital view: the doctor of the hospital that left is
@@ -404,7 +406,7 @@ Partial Public Class MainPage
                         Dim aContact As dbiContactItem = getDoctor(baseL.City)
                         e.Appointment.Contacts.Remove(aContact)
                         Dim location As dbiLocationItem = compareLocations(e.OriginalAppointment.Locations, e.Appointment.Locations, False)
-                        e.Appointment.Contacts.Add(getDoctor(location.City))
+                        If location IsNot Nothing Then e.Appointment.Contacts.Add(getDoctor(location.City))
 
                     End If
             End Select
@@ -702,7 +704,7 @@ Partial Public Class MainPage
         ' today, lowers the value twice and ends on the one ten days ago.
         For Each appointment As dbiAppointmentItem In dbiCalendarSL1.Appointments
             If appointment.Start.Date < dtSortOfAppointment Then
-                dtSortOfAppointment = appointment.Start
+                dtSortOfAppointment = appointment.Start.Date
             End If
         Next
 
@@ -743,9 +745,9 @@ Partial Public Class MainPage
 
         Dim strDirectoryName As String
         ' Builds a new folder name per save: "VCScheduler", the current culture's month
-        ' abbreviation with day and year, then hour and minute without padding. So 14:30 gives
-        ' "-1430" and 9:05 gives "-95".
-        strDirectoryName = "VCScheduler" & Now.ToString("MMMddyyyy") & "-" & Now.Hour.ToString & Now.Minute.ToString
+        ' abbreviation with day and year, then hour and minute with two digits each. So 14:30
+        ' gives "-1430" and 9:05 gives "-0905".
+        strDirectoryName = "VCScheduler" & Now.ToString("MMMddyyyy") & "-" & Now.Hour.ToString("00") & Now.Minute.ToString("00")
 
         errIsolatedSave = myCalendarIsolatedDB.SaveAll2LocalDirectory(strDirectoryName)
         If errIsolatedSave IsNot Nothing Then

@@ -653,11 +653,22 @@ Namespace Dbi.SLControl.dbiCalendar
 
         Private Shared Sub SwapResource(item As dbiAppointmentItem, old As Object, [new] As Object)
             If TypeOf [new] Is dbiLocationItem Then
-                Dim at As Integer = item.Locations.IndexOf(TryCast(old, dbiLocationItem))
-                If at >= 0 Then item.Locations(at) = DirectCast([new], dbiLocationItem) Else item.Locations.Add(DirectCast([new], dbiLocationItem))
+                Swap(item.Locations, TryCast(old, dbiLocationItem), DirectCast([new], dbiLocationItem))
             ElseIf TypeOf [new] Is dbiContactItem Then
-                Dim at As Integer = item.Contacts.IndexOf(TryCast(old, dbiContactItem))
-                If at >= 0 Then item.Contacts(at) = DirectCast([new], dbiContactItem) Else item.Contacts.Add(DirectCast([new], dbiContactItem))
+                Swap(item.Contacts, TryCast(old, dbiContactItem), DirectCast([new], dbiContactItem))
+            End If
+        End Sub
+
+        ''' <summary>The old column's item gives way to the new column's; an item already there
+        ''' is not added twice.</summary>
+        Private Shared Sub Swap(Of T)(items As IList(Of T), old As T, [new] As T)
+            Dim at As Integer = items.IndexOf(old)
+            If items.Contains([new]) Then
+                If at >= 0 Then items.RemoveAt(at)
+            ElseIf at >= 0 Then
+                items(at) = [new]
+            Else
+                items.Add([new])
             End If
         End Sub
 

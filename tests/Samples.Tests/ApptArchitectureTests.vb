@@ -109,10 +109,13 @@ Public Class ApptArchitectureTests
     End Sub
 
     <Theory>
-    <InlineData("viewByHospitals", "Miami, Seattle / Granger, Traverse")>
-    <InlineData("viewByDoctors", "Miami, Seattle / Granger, Traverse")>
-    Public Sub MovingToAnotherColumnSwapsThePairedItem(view As String, expected As String)
-        plugin.Send("click " & view, "cal dbiCalendarSL1 move 0 09:00 10:00 2")
+    <InlineData("viewByHospitals", 2, "Miami, Seattle / Granger, Traverse")>
+    <InlineData("viewByDoctors", 2, "Miami, Seattle / Granger, Traverse")>
+    <InlineData("viewByHospitals", 3, "Miami / Granger")>
+    <InlineData("viewByDoctors", 3, "Miami / Granger")>
+    Public Sub MovingToAnotherColumnSwapsThePairedItem(view As String, column As Integer, expected As String)
+        Assert.Contains("changed", plugin.Send("click " & view, "cal dbiCalendarSL1 move 0 09:00 10:00 " & column))
+        Assert.Equal("", plugin.Errors.ToString())
         Assert.Equal(expected, Titles(Conference))
     End Sub
 
@@ -122,7 +125,7 @@ Public Class ApptArchitectureTests
         Conference.End = monday.AddDays(-3).AddHours(10)
         plugin.Send("click saveChanges", "click OKButton")
         Restart()
-        Assert.Equal({monday.AddDays(-3), monday.AddDays(-3)}, {Calendar.DateStart.Date, Calendar.DateEnd.Date})
+        Assert.Equal({monday.AddDays(-3), monday.AddDays(-3)}, {Calendar.DateStart, Calendar.DateEnd})
         Assert.Equal("Miami, New York / Granger, Smith", Titles(Conference))
         Assert.Same(Calendar.Locations(3), Conference.Locations(0))
     End Sub
