@@ -56,6 +56,13 @@ Public Class CustomColumnsTests
         Assert.DoesNotContain(first, calendar.SelectedDates)
         Assert.DoesNotContain(first, calendar.ColumnTypes.Select(Function(c) c.Date))
         Assert.DoesNotContain("day " & first.ToString("yyyy-MM-dd"), plugin.Send("cal dbiCalendarSL1 show"))
+        ' With every date deleted, a view button shows today's month.
+        Do While calendar.SelectedDates.Count > 0
+            plugin.Send("click ListBoxSelectedDates[0]")
+        Loop
+        plugin.Send("click ButtonMonthView")
+        Assert.Equal("", plugin.Errors.ToString())
+        Assert.Equal({CObj(enumViewType.Month), firstOfMonth, firstOfMonth.AddMonths(1).AddDays(-1)}, {CObj(calendar.ViewType), calendar.DateStart, calendar.DateEnd})
     End Sub
 
     <Fact>
