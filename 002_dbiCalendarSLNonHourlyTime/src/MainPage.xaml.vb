@@ -121,7 +121,7 @@ Public Class MainPage
             appLength = e.Appointment.End - e.Appointment.Start
 
             'This block of code checks that the appointment is not longer than 8 minutes and if it is short, then the appointment is not changed and the original appointment is left untouched.
-            If appLength.Minutes <> 8 Then
+            If appLength.TotalMinutes <> 8 Then
                 e.AllowChange = False
             Else
 
@@ -217,6 +217,7 @@ Public Class MainPage
         ResInfo = Application.GetResourceStream(New Uri("/dbiCalendarSLNonHourlyTime;component/" + nameOfFile2Load, UriKind.Relative))
         Dim myStreamRead As New System.IO.StreamReader(ResInfo.Stream)
         myString = myStreamRead.ReadToEnd
+        myStreamRead.Close()
 
         Dim teeTimeText() As String
         ' Each newline character is a separate separator, so a file with CR LF line ends gives an
