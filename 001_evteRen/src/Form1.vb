@@ -140,42 +140,43 @@ Public Class Form1
 
     ''' <summary>
     ''' Disabling the timer first makes this a one-shot handler. The tick fires once, runs every
-    ''' registration for the chosen platform, then shows the Complete button.
+    ''' registration for the chosen platform, reports the steps that failed, then shows the
+    ''' Complete button.
     ''' </summary>
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         Me.Timer1.Enabled = False
+        Dim failures As String = ""
 
         Select Case CurrentPlatform
             Case FrameworkPlatform.DOTNET
-                ' Each step has its own empty Catch, so a failure for one Visual Studio version
-                ' (for example a registry access error) is skipped silently and the next step
-                ' still runs. The user sees no error either way.
+                ' Each step has its own Catch, so a failure for one Visual Studio version (for
+                ' example a registry access error) is noted and the next step still runs.
                 Try
                     AddRegistrySettings2005()
                 Catch ex As Exception
-
+                    failures &= ex.Message & vbCrLf
                 End Try
 
                 Try
                     AddRegistrySettings2008()
                 Catch ex As Exception
-
+                    failures &= ex.Message & vbCrLf
                 End Try
                 Try
                     AddRegistrySettings2010()
                 Catch ex As Exception
-
+                    failures &= ex.Message & vbCrLf
                 End Try
                 Try
                     AddRegistrySettings2012()
                 Catch ex As Exception
-
+                    failures &= ex.Message & vbCrLf
                 End Try
                 ' Help registration runs last, and only for .NET products.
                 Try
                     RegisterHelp()
                 Catch ex As Exception
-
+                    failures &= ex.Message & vbCrLf
                 End Try
             ' Silverlight products get only the SDK registration. No .NETFramework keys and no
             ' help registration are written for them.
@@ -183,10 +184,13 @@ Public Class Form1
                 Try
                     AddRegistrySettingsSilverlight5()
                 Catch ex As Exception
-
+                    failures &= ex.Message & vbCrLf
                 End Try
         End Select
 
+        If failures <> "" Then
+            MsgBox("Registration did not complete. You will need to manually configure your references in your projects." & vbCrLf & vbCrLf & failures, vbCritical, "Error registering...")
+        End If
         ' The button is shown whether or not any step succeeded.
         Me.cbComplete.Visible = True
         Me.Refresh()
@@ -206,12 +210,12 @@ Public Class Form1
         derivedPath = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\Microsoft\VisualStudio\8.0", "CLR Version", "v2.0.50727")
 
         ' The deletes have no Catch. The first exception skips the remaining deletes and, after
-        ' the Finally runs, leaves the method before anything is created; the caller's empty Catch
-        ' then swallows it.
+        ' the Finally runs, leaves the method before anything is created; the caller reports it.
+        ' The product key goes with any subkeys an earlier install left under it.
         Try
             'Delete Old (for upgrades)
             If Not My.Computer.Registry.LocalMachine.OpenSubKey("Software\Microsoft\.NETFramework\" & derivedPath & "\AssemblyFoldersEx\" & curInformation.ToolBoxTab) Is Nothing Then
-                My.Computer.Registry.LocalMachine.DeleteSubKey("Software\Microsoft\.NETFramework\" & derivedPath & "\AssemblyFoldersEx\" & curInformation.ToolBoxTab)
+                My.Computer.Registry.LocalMachine.DeleteSubKeyTree("Software\Microsoft\.NETFramework\" & derivedPath & "\AssemblyFoldersEx\" & curInformation.ToolBoxTab)
             End If
             If Not My.Computer.Registry.LocalMachine.OpenSubKey("Software\Microsoft\.NETFramework\" & derivedPath & "\AssemblyFoldersEx\" & curInformation.ToolBoxTab & "\Demo Assemblies") Is Nothing Then
                 My.Computer.Registry.LocalMachine.DeleteSubKey("Software\Microsoft\.NETFramework\" & derivedPath & "\AssemblyFoldersEx\" & curInformation.ToolBoxTab & "\Demo Assemblies")
@@ -237,6 +241,7 @@ Public Class Form1
             regKey = My.Computer.Registry.LocalMachine.CreateSubKey("Software\Microsoft\.NETFramework\" & derivedPath & "\AssemblyFoldersEx\" & curInformation.ToolBoxTab)
             'Set the value to the current path of the DB75 Assemblies, so Visual Studio 2005 will recognize our dlls...
             regKey.SetValue("", (Application.StartupPath.ToString & "\"))
+            regKey.Close()
 
             'Also need to add the 'base' assemblies here too
             regKey = My.Computer.Registry.LocalMachine.CreateSubKey("Software\Microsoft\.NETFramework\" & derivedPath & "\AssemblyFoldersEx\zalvevik BaseAssemblies")
@@ -245,9 +250,10 @@ Public Class Form1
             ' LastIndexOf returns -1, so the first 7 characters are kept. The product key above is
             ' already written, so a throw here leaves it in place.
             regKey.SetValue("", Application.StartupPath.Substring(0, Application.StartupPath.LastIndexOf("ZALVEVIKTech") + 8) & "zalvevikBaseAssemblies\")
+            regKey.Close()
 
         Catch ex As Exception
-
+            Throw
         End Try
         My.Computer.Registry.LocalMachine.Close()
     End Sub
@@ -266,7 +272,7 @@ Public Class Form1
         Try
             'Delete Old (for upgrades)
             If Not My.Computer.Registry.LocalMachine.OpenSubKey("Software\Microsoft\.NETFramework\" & derivedPath & "\AssemblyFoldersEx\" & curInformation.ToolBoxTab) Is Nothing Then
-                My.Computer.Registry.LocalMachine.DeleteSubKey("Software\Microsoft\.NETFramework\" & derivedPath & "\AssemblyFoldersEx\" & curInformation.ToolBoxTab)
+                My.Computer.Registry.LocalMachine.DeleteSubKeyTree("Software\Microsoft\.NETFramework\" & derivedPath & "\AssemblyFoldersEx\" & curInformation.ToolBoxTab)
             End If
             If Not My.Computer.Registry.LocalMachine.OpenSubKey("Software\Microsoft\.NETFramework\" & derivedPath & "\AssemblyFoldersEx\" & curInformation.ToolBoxTab & "\Demo Assemblies") Is Nothing Then
                 My.Computer.Registry.LocalMachine.DeleteSubKey("Software\Microsoft\.NETFramework\" & derivedPath & "\AssemblyFoldersEx\" & curInformation.ToolBoxTab & "\Demo Assemblies")
@@ -289,15 +295,17 @@ Public Class Form1
             regKey = My.Computer.Registry.LocalMachine.CreateSubKey("Software\Microsoft\.NETFramework\" & derivedPath & "\AssemblyFoldersEx\" & curInformation.ToolBoxTab)
             'Set the value to the current path of the DB75 Assemblies, so Visual Studio 2008 will recognize our dlls...
             regKey.SetValue("", (Application.StartupPath.ToString & "\"))
+            regKey.Close()
 
             'Also need to add the 'base' assemblies here too
             regKey = My.Computer.Registry.LocalMachine.CreateSubKey("Software\Microsoft\.NETFramework\" & derivedPath & "\AssemblyFoldersEx\zalvevik BaseAssemblies")
             ' Same base-folder cut as in the 2005 method: the index of the last "ZALVEVIKTech" plus
             ' 8, or 7 characters when it is absent.
             regKey.SetValue("", Application.StartupPath.Substring(0, Application.StartupPath.LastIndexOf("ZALVEVIKTech") + 8) & "zalvevikBaseAssemblies\")
+            regKey.Close()
 
         Catch ex As Exception
-
+            Throw
         End Try
         My.Computer.Registry.LocalMachine.Close()
 
@@ -317,7 +325,7 @@ Public Class Form1
         Try
             'Delete Old (for upgrades)
             If Not My.Computer.Registry.LocalMachine.OpenSubKey("Software\Microsoft\.NETFramework\" & derivedPath & "\AssemblyFoldersEx\" & curInformation.ToolBoxTab) Is Nothing Then
-                My.Computer.Registry.LocalMachine.DeleteSubKey("Software\Microsoft\.NETFramework\" & derivedPath & "\AssemblyFoldersEx\" & curInformation.ToolBoxTab)
+                My.Computer.Registry.LocalMachine.DeleteSubKeyTree("Software\Microsoft\.NETFramework\" & derivedPath & "\AssemblyFoldersEx\" & curInformation.ToolBoxTab)
             End If
             If Not My.Computer.Registry.LocalMachine.OpenSubKey("Software\Microsoft\.NETFramework\" & derivedPath & "\AssemblyFoldersEx\" & curInformation.ToolBoxTab & "\Demo Assemblies") Is Nothing Then
                 My.Computer.Registry.LocalMachine.DeleteSubKey("Software\Microsoft\.NETFramework\" & derivedPath & "\AssemblyFoldersEx\" & curInformation.ToolBoxTab & "\Demo Assemblies")
@@ -346,14 +354,16 @@ Public Class Form1
             regKey = My.Computer.Registry.LocalMachine.CreateSubKey("Software\Microsoft\.NETFramework\" & derivedPath & "\AssemblyFoldersEx\" & curInformation.ToolBoxTab)
             'Set the value to the current path of the DB75 Assemblies, so Visual Studio 2010 will recognize our dlls...
             regKey.SetValue("", (Application.StartupPath.ToString & "\"))
+            regKey.Close()
 
             'Also need to add the 'base' assemblies here too
             regKey = My.Computer.Registry.LocalMachine.CreateSubKey("Software\Microsoft\.NETFramework\" & derivedPath & "\AssemblyFoldersEx\zalvevik BaseAssemblies")
             ' Same base-folder cut as in the 2005 method.
             regKey.SetValue("", Application.StartupPath.Substring(0, Application.StartupPath.LastIndexOf("ZALVEVIKTech") + 8) & "zalvevikBaseAssemblies\")
+            regKey.Close()
 
         Catch ex As Exception
-
+            Throw
         End Try
         My.Computer.Registry.LocalMachine.Close()
 
@@ -372,7 +382,7 @@ Public Class Form1
         Try
             'Delete Old (for upgrades)
             If Not My.Computer.Registry.LocalMachine.OpenSubKey("Software\Microsoft\.NETFramework\" & derivedPath & "\AssemblyFoldersEx\" & curInformation.ToolBoxTab) Is Nothing Then
-                My.Computer.Registry.LocalMachine.DeleteSubKey("Software\Microsoft\.NETFramework\" & derivedPath & "\AssemblyFoldersEx\" & curInformation.ToolBoxTab)
+                My.Computer.Registry.LocalMachine.DeleteSubKeyTree("Software\Microsoft\.NETFramework\" & derivedPath & "\AssemblyFoldersEx\" & curInformation.ToolBoxTab)
             End If
             If Not My.Computer.Registry.LocalMachine.OpenSubKey("Software\Microsoft\.NETFramework\" & derivedPath & "\AssemblyFoldersEx\" & curInformation.ToolBoxTab & "\Demo Assemblies") Is Nothing Then
                 My.Computer.Registry.LocalMachine.DeleteSubKey("Software\Microsoft\.NETFramework\" & derivedPath & "\AssemblyFoldersEx\" & curInformation.ToolBoxTab & "\Demo Assemblies")
@@ -399,13 +409,15 @@ Public Class Form1
             regKey = My.Computer.Registry.LocalMachine.CreateSubKey("Software\Microsoft\.NETFramework\" & derivedPath & "\AssemblyFoldersEx\" & curInformation.ToolBoxTab)
             'Set the value to the current path of the DB75 Assemblies, so Visual Studio 2012 will recognize our dlls...
             regKey.SetValue("", (Application.StartupPath.ToString & "\"))
+            regKey.Close()
 
             'Also need to add the 'base' assemblies here too
             regKey = My.Computer.Registry.LocalMachine.CreateSubKey("Software\Microsoft\.NETFramework\" & derivedPath & "\AssemblyFoldersEx\zalvevik BaseAssemblies")
             regKey.SetValue("", Application.StartupPath.Substring(0, Application.StartupPath.LastIndexOf("ZALVEVIKTech") + 8) & "zalvevikBaseAssemblies\")
+            regKey.Close()
 
         Catch ex As Exception
-
+            Throw
         End Try
         My.Computer.Registry.LocalMachine.Close()
 
@@ -440,11 +452,11 @@ Public Class Form1
         Dim regKey As Microsoft.Win32.RegistryKey, toolboxKey As Microsoft.Win32.RegistryKey, tabKey As RegistryKey
 
         ' As in the .NET methods, a throw during the deletes leaves the method through the Finally
-        ' before anything is written, and the caller ignores it.
+        ' before anything is written, and the caller reports it.
         Try
             'Delete Old (for upgrades)
             If Not My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Microsoft SDKs\Silverlight\v5.0\AssemblyFoldersEx\" & curInformation.ToolBoxTab) Is Nothing Then
-                My.Computer.Registry.LocalMachine.DeleteSubKey("SOFTWARE\Microsoft\Microsoft SDKs\Silverlight\v5.0\AssemblyFoldersEx\" & curInformation.ToolBoxTab)
+                My.Computer.Registry.LocalMachine.DeleteSubKeyTree("SOFTWARE\Microsoft\Microsoft SDKs\Silverlight\v5.0\AssemblyFoldersEx\" & curInformation.ToolBoxTab)
             End If
             If Not My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Microsoft SDKs\Silverlight\v5.0\AssemblyFoldersEx\" & curInformation.ToolBoxTab & "\Toolbox") Is Nothing Then
                 My.Computer.Registry.LocalMachine.DeleteSubKey("SOFTWARE\Microsoft\Microsoft SDKs\Silverlight\v5.0\AssemblyFoldersEx\" & curInformation.ToolBoxTab & "\Toolbox")
@@ -458,14 +470,15 @@ Public Class Form1
             My.Computer.Registry.LocalMachine.Close()
         End Try
 
-        ' Both nested Try blocks swallow errors, so a failure stops the remaining writes with no
-        ' message, and keys already written stay in place.
+        ' A failure stops the remaining writes and goes on to the caller, which reports it; keys
+        ' already written stay in place.
         Try
             Try
                 'Create the key, if it's not already there (MSDN Says Write-through on open is sub-optimal...)
                 regKey = My.Computer.Registry.LocalMachine.CreateSubKey("SOFTWARE\Microsoft\Microsoft SDKs\Silverlight\v5.0\AssemblyFoldersEx\" & curInformation.ToolBoxTab)
                 'Set the value to the current path of the DB75 Assemblies, so Visual Studio will recognize our dlls...
                 regKey.SetValue("", (Application.StartupPath))
+                regKey.Close()
 
                 'Now - with SL, make tab for control
                 'Need to create the keys for TabName and ToolboxBitmap
@@ -475,6 +488,7 @@ Public Class Form1
                 ' TabName gets the same ToolBoxTab text as the product key name. The Toolbox key's
                 ' default value points at the same folder as the product key.
                 toolboxKey.SetValue("", Application.StartupPath)
+                toolboxKey.Close()
 
                 'Add Samples
                 tabKey = My.Computer.Registry.LocalMachine.CreateSubKey("SOFTWARE\Microsoft\Microsoft SDKs\Silverlight\v5.0\AssemblyFoldersEx\" & curInformation.ToolBoxTab & " Demo Assemblies")
@@ -483,15 +497,16 @@ Public Class Form1
                 ' folder separator plus "\Samples\Web Pages\": for C:\Prod\Bin it becomes
                 ' C:\Prod\Samples\Web Pages\.
                 tabKey.SetValue("", Application.StartupPath.Substring(0, Application.StartupPath.LastIndexOf(IO.Path.DirectorySeparatorChar)) & "\Samples\Web Pages\")
+                tabKey.Close()
 
 
             Catch ex As Exception
-
+                Throw
             End Try
         Catch ex As Exception
-
+            Throw
         End Try
-        ' Runs after both Try blocks, so it is reached even when a write failed.
+        ' Runs after both Try blocks when every write succeeded.
         My.Computer.Registry.LocalMachine.Close()
     End Sub
 

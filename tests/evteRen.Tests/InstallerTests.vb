@@ -47,31 +47,51 @@ Public Class InstallerTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub RunningAgainFromAnotherFolderReplacesTheKeys()
+    <Theory>
+    <InlineData("StudioControlsNET", "Studio Controls for .NET Install", "\", "Software\Microsoft\.NETFramework\v2.0.50727\AssemblyFoldersEx\StudioControlsNET",
+                "Software\Microsoft\.NETFramework\v4.0.30128\AssemblyFoldersEx\StudioControlsNET", "Software\Microsoft\.NETFramework\v4.5.50709\AssemblyFoldersEx\StudioControlsNET")>
+    <InlineData("zalvevikCalendarSL", "zalvevikCalendarSL Install", "", SilverlightKey & "zalvevikCalendarSL")>
+    Public Sub RunningAgainFromAnotherFolderReplacesTheKeys(tab As String, title As String, slash As String, ParamArray productKeys As String())
         Dim registry As String
-        Dim productKey As String = String.Format(NetKey, "v4.5.50709", "StudioControlsNET")
-        Using first As New Installer("StudioControlsNET")
+        ' The last key gets a Toolbox subkey for a Silverlight product.
+        Dim productKey As String = productKeys.Last()
+        Using first As New Installer(tab)
             first.Start()
             Assert.True(Finished())
-            first.ClickComplete("Studio Controls for .NET Install")
+            first.ClickComplete(title)
             Assert.True(first.Program.WaitForExit(10000))
-            Assert.Equal(first.BinFolder & "\", first.HklmDefault(productKey))
+            Assert.Equal(first.BinFolder & slash, first.HklmDefault(productKey))
             ' A value that an earlier version left in the product's key.
             Dim values As XDocument = XDocument.Load(first.ValuesFile(productKey))
             values.Root.Add(New XElement("value", New XAttribute("name", "Old"), New XAttribute("type", "string"), "old"))
             values.Save(first.ValuesFile(productKey))
             registry = first.RegistryPath
         End Using
-        Using second As New Installer("StudioControlsNET", registry)
+        Using second As New Installer(tab, registry)
             second.Start()
             Assert.True(Finished())
-            second.ClickComplete("Studio Controls for .NET Install")
+            second.ClickComplete(title)
             Assert.True(second.Program.WaitForExit(10000))
-            For Each version As String In Versions
-                Assert.Equal(second.BinFolder & "\", second.HklmDefault(String.Format(NetKey, version, "StudioControlsNET")))
+            For Each key As String In productKeys
+                Assert.Equal(second.BinFolder & slash, second.HklmDefault(key))
             Next
             Assert.Null(second.HklmValue(productKey, "Old"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AFailedRegistrationIsReportedBeforeComplete()
+        Using run As New Installer("StudioControlsNET")
+            ' No .NETFramework key can be made where a file of that name stands.
+            Dim microsoft As String = IO.Path.Combine(run.RegistryPath, "LocalMachine", "software", "microsoft")
+            IO.Directory.CreateDirectory(microsoft)
+            IO.File.WriteAllText(IO.Path.Combine(microsoft, ".netframework"), "")
+            run.Start()
+            Assert.True(Installer.WaitFor(Function() Installer.Windows("^Error registering\.\.\.$").Length > 0))
+            Assert.Empty(Installer.Windows("^Complete$"))
+            Installer.PressEnter(Installer.Windows("^Error registering\.\.\.$")(0))
+            Assert.True(Finished())
+            Assert.Equal(2, run.HelpLog.Length)
         End Using
     End Sub
 
