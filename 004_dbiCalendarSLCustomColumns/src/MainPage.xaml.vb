@@ -33,31 +33,33 @@ Partial Public Class MainPage
         Dim viewSetting As Dbi.SLControl.dbiCalendar.enumViewType = Dbi.SLControl.dbiCalendar.enumViewType.DayView
         Dim earliestDate As Date = Today
         Dim latestDate As Date = Today
+        ' With no date selected, today stands for the earliest and latest selected dates.
+        Dim selectedDates As IEnumerable(Of Date) = Me.dbiCalendarSL1.SelectedDates.DefaultIfEmpty(Today)
 
         ' The Tag strings must match the Tag values set on the buttons in MainPage.xaml. An
         ' unmatched Tag falls through with the defaults: day view, with today as both ends of the
-        ' range. With no date selected, today stands for the earliest and latest selected dates.
+        ' range.
         Select Case currentButton.Tag
             Case "Day"
                 viewSetting = Dbi.SLControl.dbiCalendar.enumViewType.DayView
-                earliestDate = Me.dbiCalendarSL1.SelectedDates.DefaultIfEmpty(Today).Min
-                latestDate = Me.dbiCalendarSL1.SelectedDates.DefaultIfEmpty(Today).Max
+                earliestDate = selectedDates.Min
+                latestDate = selectedDates.Max
                 Me.dbiCalendarSL1.NavigationArea = False
             Case "Week View"
                 viewSetting = Dbi.SLControl.dbiCalendar.enumViewType.WeekView
                 ' The week range starts on the Monday of the earliest selected date's week. For
                 ' example, a Wednesday on the 3rd gives Monday the 1st.
-                earliestDate = getFirstMonday(Me.dbiCalendarSL1.SelectedDates.DefaultIfEmpty(Today).Min())
-                latestDate = Me.dbiCalendarSL1.SelectedDates.DefaultIfEmpty(Today).Max
+                earliestDate = getFirstMonday(selectedDates.Min())
+                latestDate = selectedDates.Max
                 Me.dbiCalendarSL1.NavigationArea = True
             Case "Month View"
                 viewSetting = Dbi.SLControl.dbiCalendar.enumViewType.MonthView
                 ' The month range runs from the 1st of the earliest selected month to the last day
                 ' of the latest selected month.
-                earliestDate = New Date(Me.dbiCalendarSL1.SelectedDates.DefaultIfEmpty(Today).Min.Year, Me.dbiCalendarSL1.SelectedDates.DefaultIfEmpty(Today).Min.Month, 1)
+                earliestDate = New Date(selectedDates.Min.Year, selectedDates.Min.Month, 1)
                 ' Going to the 1st of the next month and then back one day gives the last day of
                 ' any month, whether it has 28 or 31 days.
-                Dim tempDate As Date = New Date(Me.dbiCalendarSL1.SelectedDates.DefaultIfEmpty(Today).Max.Year, Me.dbiCalendarSL1.SelectedDates.DefaultIfEmpty(Today).Max.Month, 1).AddMonths(1)
+                Dim tempDate As Date = New Date(selectedDates.Max.Year, selectedDates.Max.Month, 1).AddMonths(1)
                 latestDate = tempDate.AddDays(-1)
                 Me.dbiCalendarSL1.NavigationArea = True
         End Select

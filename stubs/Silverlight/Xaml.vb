@@ -296,12 +296,9 @@ Namespace System.Windows.Data
             transferring += 1
             Try
                 ' As in Silverlight, a dependency property gets the value through SetValue, not its setter.
+                Dim value As Object = ConvertValue(current, targetProperty.PropertyType)
                 Dim dp As DependencyProperty = DependencyProperty.Find(target.GetType(), targetProperty.Name)
-                If dp Is Nothing Then
-                    targetProperty.SetValue(target, ConvertValue(current, targetProperty.PropertyType))
-                Else
-                    target.SetValue(dp, ConvertValue(current, targetProperty.PropertyType))
-                End If
+                If dp Is Nothing Then targetProperty.SetValue(target, value) Else target.SetValue(dp, value)
             Finally
                 transferring -= 1
             End Try
