@@ -7,7 +7,6 @@ Public Class MainPage
 
     Inherits UserControl
 
-    Private _myConfirmationGenerator As Random = New Random(DateTime.Now.Ticks Mod Integer.MaxValue)
     Private _confirmationRng As RandomNumberGenerator = New RNGCryptoServiceProvider()
 
     ''' <summary>
@@ -117,7 +116,6 @@ Public Class MainPage
         ' freely.
         If e.Appointment.ReadOnly = True Then
             Dim appLength As TimeSpan
-            appLength = New TimeSpan
             appLength = e.Appointment.End - e.Appointment.Start
 
             'This block of code checks that the appointment is not longer than 8 minutes and if it is short, then the appointment is not changed and the original appointment is left untouched.
@@ -170,7 +168,7 @@ Public Class MainPage
                 ' given to loaded bookings.
                 e.Appointment.Tag = sConf
                 MessageBox.Show("Tee Time Confirmed.  " + vbCrLf + vbCrLf + _
-                                "Please note your confirmation number ... " + sConf.ToString() + vbCrLf + vbCrLf + "THIS IS REQUIRED TO MOVE OR DELETE YOUR TEE TIME.", "Tee Time Confirmation", MessageBoxButton.OK)
+                                "Please note your confirmation number ... " + sConf + vbCrLf + vbCrLf + "THIS IS REQUIRED TO MOVE OR DELETE YOUR TEE TIME.", "Tee Time Confirmation", MessageBoxButton.OK)
             End If
 
 
@@ -209,7 +207,6 @@ Public Class MainPage
         '   it is reading it a text file in the project.
         '   It loads the tee times in a newAppointment collection.
         Dim myString As String
-        myString = ""
         Dim newAppointmentCollection As New Dbi.SLControl.dbiCalendar.dbiAppointmentItemCollection
 
         Dim ResInfo As System.Windows.Resources.StreamResourceInfo
@@ -225,27 +222,25 @@ Public Class MainPage
         ' are skipped.
         teeTimeText = myString.Split(vbCrLf.ToCharArray)
         Dim n As Integer
-        Dim minutesFromStart As Integer
+        Dim slotsFromStart As Integer
         Dim courseNumber As Integer
         Dim appointmentLength As Integer
-        Dim addToEarly As Boolean
         n = 0
-        minutesFromStart = 0
+        slotsFromStart = 0
         courseNumber = 0
         appointmentLength = 8
-        addToEarly = False
 
         ' Stops one entry before the end, so the last entry after the split is never read.
         Do While n < teeTimeText.Count - 1
 
-            If teeTimeText(n).ToString.Length > 0 Then
+            If teeTimeText(n).Length > 0 Then
 
                 ' A course header moves to the name on the next line and switches to that location
                 ' index. Course 1 is index 0 by default.
                 If teeTimeText(n) = "Course 2" Then 'simple text for Course 2 tee times
                     n = n + 2
                     courseNumber = 1
-                    minutesFromStart = 0
+                    slotsFromStart = 0
 
                 End If
 
@@ -258,9 +253,9 @@ Public Class MainPage
                     If nameOfFile2Load = "NamesToday.txt" Then
                         ' On today's file, Course 3 starts at slot 52 (4*13). At 8 minutes a slot,
                         ' that is 416 minutes after TimeStart.
-                        minutesFromStart = (4 * 13)
+                        slotsFromStart = (4 * 13)
                     Else
-                        minutesFromStart = 0
+                        slotsFromStart = 0
                     End If
 
                 End If
@@ -270,13 +265,13 @@ Public Class MainPage
                 If teeTimeText(n).Contains("Blank") Then
                     If teeTimeText(n).Substring(0, 1) = "B" Then
                         'means it is a single Blank
-                        minutesFromStart += 1
+                        slotsFromStart += 1
                         n += 2
                     Else
                         'means has number in front of B
                         Dim intNumBreak As Integer
                         intNumBreak = Convert.ToInt16(teeTimeText(n).Substring(0, teeTimeText(n).IndexOf("B")))
-                        minutesFromStart += intNumBreak
+                        slotsFromStart += intNumBreak
                         n += 2
                     End If
                 End If
@@ -285,9 +280,9 @@ Public Class MainPage
                 appointmentLength = 8
                 Dim newAppointment As New Dbi.SLControl.dbiCalendar.dbiAppointmentItem
                 newAppointment.Text = teeTimeText(n)
-                ' minutesFromStart counts slots, not minutes. Slot 3 starts 24 minutes after
-                ' TimeStart, which is added as minutes past midnight of date2Load.
-                newAppointment.Start = date2Load.Date.AddMinutes(DbiCalendarSL1.TimeStart + ((minutesFromStart * 8)))
+                ' Slot 3 starts 24 minutes after TimeStart, which is added as minutes past midnight
+                ' of date2Load.
+                newAppointment.Start = date2Load.Date.AddMinutes(DbiCalendarSL1.TimeStart + ((slotsFromStart * 8)))
                 newAppointment.End = newAppointment.Start.AddMinutes(appointmentLength)
                 newAppointment.Locations.Add(DbiCalendarSL1.Locations(courseNumber))
                 newAppointment.Locked = False
@@ -299,7 +294,7 @@ Public Class MainPage
                 If newAppointment.Start.Hour < 18 Then
                     newAppointmentCollection.Add(newAppointment)
                 End If
-                minutesFromStart += 1
+                slotsFromStart += 1
 
 
             End If
