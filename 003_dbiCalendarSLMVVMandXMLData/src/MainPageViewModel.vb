@@ -153,43 +153,43 @@ Public Class MainPageViewModel
     Private Sub dbiCalendarPropertyChanged(ByVal d As DependencyObject, _
                                     ByVal e As System.Windows.DependencyPropertyChangedEventArgs)
         Dim calendarModel As MainPageViewModel = CType(d, MainPageViewModel)
-        If e.Property Is calendarModel.vmAppointmentsProperty Then
+        If e.Property Is vmAppointmentsProperty Then
             calendarModel.NotifyPropertyChanged("vmAppointments")
         End If
-        If e.Property Is calendarModel.vmContactsProperty Then
+        If e.Property Is vmContactsProperty Then
             calendarModel.NotifyPropertyChanged("vmContacts")
         End If
 
-        If e.Property Is calendarModel.vmLocationsProperty Then
+        If e.Property Is vmLocationsProperty Then
             calendarModel.NotifyPropertyChanged("vmLocations")
         End If
-        If e.Property Is calendarModel.vmCustomAreasProperty Then
+        If e.Property Is vmCustomAreasProperty Then
             calendarModel.NotifyPropertyChanged("vmCustomAreas")
         End If
-        If e.Property Is calendarModel.vmTasksProperty Then
+        If e.Property Is vmTasksProperty Then
             calendarModel.NotifyPropertyChanged("vmTasks")
         End If
 
 
-        If e.Property Is calendarModel.vmSelectedViewProperty Then
+        If e.Property Is vmSelectedViewProperty Then
             calendarModel.NotifyPropertyChanged("vmSelectedView")
         End If
-        If e.Property Is calendarModel.vmDayViewColumnsProperty Then
+        If e.Property Is vmDayViewColumnsProperty Then
             calendarModel.NotifyPropertyChanged("vmDayViewColumns")
         End If
-        If e.Property Is calendarModel.vmCalendarStartProperty Then
+        If e.Property Is vmCalendarStartProperty Then
             calendarModel.NotifyPropertyChanged("vmCalendarStart")
         End If
-        If e.Property Is calendarModel.vmCalendarEndProperty Then
+        If e.Property Is vmCalendarEndProperty Then
             calendarModel.NotifyPropertyChanged("vmCalendarEnd")
         End If
-        If e.Property Is calendarModel.vmCalendarDateProperty Then
+        If e.Property Is vmCalendarDateProperty Then
             calendarModel.NotifyPropertyChanged("vmCalendarDate")
         End If
-        If e.Property Is calendarModel.vmViewSettingProperty Then
+        If e.Property Is vmViewSettingProperty Then
             calendarModel.NotifyPropertyChanged("vmViewSetting")
         End If
-        If e.Property Is calendarModel.vmAllDayLabelVisibilityProperty Then
+        If e.Property Is vmAllDayLabelVisibilityProperty Then
             calendarModel.NotifyPropertyChanged("vmAllDayLabelVisibility")
         End If
     End Sub
@@ -618,7 +618,6 @@ Public Class MainPageViewModel
         ' keeps the range the control already shows.
         Dim myDateStart As DateTime = mydbiCalendarSL.DateStart
         Dim myDateEnd As DateTime = mydbiCalendarSL.DateEnd
-        Dim myDay As DateTime = vmCalendarDate
         Select Case viewSetting
             Case "Day"
                 vmSelectedView = enumViewType.vs_DayView
