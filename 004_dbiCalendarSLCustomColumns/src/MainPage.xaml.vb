@@ -59,8 +59,7 @@ Partial Public Class MainPage
                 earliestDate = New Date(selectedDates.Min.Year, selectedDates.Min.Month, 1)
                 ' Going to the 1st of the next month and then back one day gives the last day of
                 ' any month, whether it has 28 or 31 days.
-                Dim tempDate As Date = New Date(selectedDates.Max.Year, selectedDates.Max.Month, 1).AddMonths(1)
-                latestDate = tempDate.AddDays(-1)
+                latestDate = New Date(selectedDates.Max.Year, selectedDates.Max.Month, 1).AddMonths(1).AddDays(-1)
                 Me.dbiCalendarSL1.NavigationArea = True
         End Select
 
@@ -85,14 +84,13 @@ Partial Public Class MainPage
     End Sub
 
     ''' <summary>
-    ''' Week and month views page by hand here. earliestDate holds DateEnd and latestDate holds
-    ''' DateStart.
+    ''' Week and month views page by hand here.
     ''' </summary>
     Private Sub dbiCalendarSL1_NavigationButtonClick(sender As Object, e As Dbi.SLControl.dbiCalendar.NavigationButtonClickEventArgs) Handles dbiCalendarSL1.NavigationButtonClick
 
         'here we need to work out the custom navigation
-        Dim earliestDate As Date = dbiCalendarSL1.DateEnd
-        Dim latestDate As Date = dbiCalendarSL1.DateStart
+        Dim currentDateEnd As Date = dbiCalendarSL1.DateEnd
+        Dim currentDateStart As Date = dbiCalendarSL1.DateStart
         Select Case dbiCalendarSL1.ViewType
             Case Dbi.SLControl.dbiCalendar.enumViewType.DayView
                 'there is no need to do anthing here as the control's day navigation works for this test app
@@ -102,11 +100,11 @@ Partial Public Class MainPage
                 ' first. Either way DateStart never passes DateEnd between the two assignments.
                 If e.Button = Dbi.SLControl.dbiCalendar.enumNavigationButton.rightArrow Then
                     'right arrow
-                    dbiCalendarSL1.DateEnd = earliestDate.AddDays(7)
-                    dbiCalendarSL1.DateStart = latestDate.AddDays(7)
+                    dbiCalendarSL1.DateEnd = currentDateEnd.AddDays(7)
+                    dbiCalendarSL1.DateStart = currentDateStart.AddDays(7)
                 Else
-                    dbiCalendarSL1.DateStart = latestDate.AddDays(-7)
-                    dbiCalendarSL1.DateEnd = earliestDate.AddDays(-7)
+                    dbiCalendarSL1.DateStart = currentDateStart.AddDays(-7)
+                    dbiCalendarSL1.DateEnd = currentDateEnd.AddDays(-7)
                 End If
 
             Case Dbi.SLControl.dbiCalendar.enumViewType.MonthView
