@@ -460,7 +460,7 @@ Partial Public Class MainPage
             End If
 
             'Define the image margin
-            Dim _imgSize As New Thickness(1)
+            Dim _imgMargin As New Thickness(1)
 
             'Create the first image
             Dim _imgMeet As New Controls.Image
@@ -472,7 +472,7 @@ Partial Public Class MainPage
                 .Tag = "Meetings"
                 .Width = 16
                 .Height = 16
-                .Margin = _imgSize
+                .Margin = _imgMargin
                 .Source =
                     New BitmapImage(
                         New Uri(
@@ -499,7 +499,7 @@ Partial Public Class MainPage
                 .Tag = "Notes"
                 .Width = 16
                 .Height = 16
-                .Margin = _imgSize
+                .Margin = _imgMargin
                 .Source =
                     New BitmapImage(
                         New Uri(
@@ -526,7 +526,7 @@ Partial Public Class MainPage
                 .Tag = "Reminders"
                 .Width = 16
                 .Height = 16
-                .Margin = _imgSize
+                .Margin = _imgMargin
                 .Source =
                     New BitmapImage(
                         New Uri(
@@ -889,10 +889,8 @@ Partial Public Class MainPage
         ' Rooms 200 and 400 reuse the control's title brush as their track background, with white
         ' titles, so the four tracks alternate. CType throws if TitleForeground is not a
         ' SolidColorBrush.
-        Dim _brushDarkSlateBlue As New SolidColorBrush
-
-        _brushDarkSlateBlue = CType(dbiCalendarSL1.TitleForeground,
-                                    SolidColorBrush)
+        Dim _brushDarkSlateBlue As SolidColorBrush =
+            CType(dbiCalendarSL1.TitleForeground, SolidColorBrush)
 
         Dim _brushWhite As New SolidColorBrush(Color.FromArgb(255, 255, 255,
                                                               255))
@@ -933,7 +931,7 @@ Partial Public Class MainPage
     ''' </summary>
     Private Sub LoadCustomAreas()
         'create a brush for our custom area
-        Dim _whiteTransparent As _
+        Dim _yellowTransparent As _
                 New SolidColorBrush(Color.FromArgb(60, 255, 255, 0))
 
         ' Both area brushes use alpha 60 of 255, so the booked slots beneath stay visible.
@@ -947,7 +945,7 @@ Partial Public Class MainPage
         'Lunch - repeats daily
         Dim _lunch As New dbiCustomArea(_currentDate.AddHours(12),
                                         _currentDate.AddHours(13),
-                                        _whiteTransparent, False)
+                                        _yellowTransparent, False)
 
         ' Daily is set on lunch only. cellInCustomArea skips Daily areas, so only the
         ' carpet-cleaning area can bring up the unavailable text.
