@@ -18,7 +18,7 @@ Partial Public Class MainPage
     ''' below goes through it, and each treats the returned Exception as a failure when it is not
     ''' Nothing.
     ''' </summary>
-    Dim WithEvents myCalendarIsolatedDB As dbiCalendarSLDB.dbiCalendarSLDB
+    Dim WithEvents myCalendarDB As dbiCalendarSLDB.dbiCalendarSLDB
     Dim appointmentUnderMouse As dbiAppointmentItem = Nothing
 
     ''' <summary>
@@ -47,9 +47,9 @@ Partial Public Class MainPage
         InitializeComponent()
         ' Must follow InitializeComponent, because dbiCalendarSL1 is only assigned by the FindName
         ' lookups in that call; before it the field is Nothing.
-        myCalendarIsolatedDB = New dbiCalendarSLDB.dbiCalendarSLDB(dbiCalendarSL1, "")
-        myCalendarIsolatedDB.SaveCompleteMessage = True
-        myCalendarIsolatedDB.LoadCompleteMessage = True
+        myCalendarDB = New dbiCalendarSLDB.dbiCalendarSLDB(dbiCalendarSL1, "")
+        myCalendarDB.SaveCompleteMessage = True
+        myCalendarDB.LoadCompleteMessage = True
 
     End Sub
 
@@ -688,7 +688,7 @@ Partial Public Class MainPage
     ''' </summary>
     Public Sub LoadFromIsolatedStorage()
         Dim errloadingiso As Exception = Nothing
-        errloadingiso = myCalendarIsolatedDB.LoadAllFromIsolatedStorage()
+        errloadingiso = myCalendarDB.LoadAllFromIsolatedStorage()
         If errloadingiso Is Nothing = False Then
             MessageBox.Show(errloadingiso.Message & vbCrLf & vbCrLf &
             "Loading demo data.")
@@ -698,27 +698,27 @@ Partial Public Class MainPage
 
         End If
 
-        Dim dtSortOfAppointment As Date = Today()
+        Dim dtEarliestAppointment As Date = Today()
 
         ' Example: with appointments three and ten days ago plus one tomorrow, the scan starts at
         ' today, lowers the value twice and ends on the one ten days ago.
         For Each appointment As dbiAppointmentItem In dbiCalendarSL1.Appointments
-            If appointment.Start.Date < dtSortOfAppointment Then
-                dtSortOfAppointment = appointment.Start.Date
+            If appointment.Start.Date < dtEarliestAppointment Then
+                dtEarliestAppointment = appointment.Start.Date
             End If
         Next
 
         dbiCalendarSL1.ViewType = enumViewType.Day
         ' Same end-first rule as the navigation handlers, so DateStart never lies after DateEnd
         ' between the two assignments.
-        If dbiCalendarSL1.DateEnd < dtSortOfAppointment Then
-            dbiCalendarSL1.DateEnd = dtSortOfAppointment
-            dbiCalendarSL1.DateStart = dtSortOfAppointment
+        If dbiCalendarSL1.DateEnd < dtEarliestAppointment Then
+            dbiCalendarSL1.DateEnd = dtEarliestAppointment
+            dbiCalendarSL1.DateStart = dtEarliestAppointment
         Else
-            dbiCalendarSL1.DateStart = dtSortOfAppointment
-            dbiCalendarSL1.DateEnd = dtSortOfAppointment
+            dbiCalendarSL1.DateStart = dtEarliestAppointment
+            dbiCalendarSL1.DateEnd = dtEarliestAppointment
         End If
-        dbiCalendarSL1.Date = dtSortOfAppointment
+        dbiCalendarSL1.Date = dtEarliestAppointment
     End Sub
 
     ''' <summary>
@@ -730,7 +730,7 @@ Partial Public Class MainPage
 
         Dim errSave2Iso As Exception = Nothing
 
-        errSave2Iso = myCalendarIsolatedDB.SaveAll2IsolatedStorage()
+        errSave2Iso = myCalendarDB.SaveAll2IsolatedStorage()
         If errSave2Iso IsNot Nothing Then
             MessageBox.Show(errSave2Iso.Message)
         Else
@@ -741,7 +741,7 @@ Partial Public Class MainPage
     End Sub
 
     Public Sub Save2LocalStorage()
-        Dim errIsolatedSave As Exception = Nothing
+        Dim errLocalSave As Exception = Nothing
 
         Dim strDirectoryName As String
         ' Builds a new folder name per save: "VCScheduler", the current culture's month
@@ -749,9 +749,9 @@ Partial Public Class MainPage
         ' gives "-1430" and 9:05 gives "-0905".
         strDirectoryName = "VCScheduler" & Now.ToString("MMMddyyyy") & "-" & Now.Hour.ToString("00") & Now.Minute.ToString("00")
 
-        errIsolatedSave = myCalendarIsolatedDB.SaveAll2LocalDirectory(strDirectoryName)
-        If errIsolatedSave IsNot Nothing Then
-            MessageBox.Show(errIsolatedSave.Message)
+        errLocalSave = myCalendarDB.SaveAll2LocalDirectory(strDirectoryName)
+        If errLocalSave IsNot Nothing Then
+            MessageBox.Show(errLocalSave.Message)
         Else
             ' Set only on success; the Loaded handler reads only the Save2Isolated flag.
             appSettings("Save2Local") = True
@@ -765,7 +765,7 @@ Partial Public Class MainPage
     ''' </summary>
     Public Sub LoadFromLocalStorage()
         Dim errLoadingLocal As Exception = Nothing
-        errLoadingLocal = myCalendarIsolatedDB.LoadAllFromLocalDirectory()
+        errLoadingLocal = myCalendarDB.LoadAllFromLocalDirectory()
         If errLoadingLocal IsNot Nothing Then
             MessageBox.Show(errLoadingLocal.Message)
         Else
