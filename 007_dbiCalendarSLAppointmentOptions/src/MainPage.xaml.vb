@@ -110,13 +110,13 @@ Partial Public Class MainPage
 #Region "Appointment Options"
 
     ''' <summary>
-    ''' Image1 is set on every appointment, but clear flips to False after the first pass, so only
-    ''' the first appointment enumerated gets Image2 and Image3. With the two sample appointments
-    ''' after an uncheck, the first ends with 0, 1, 2 and the second with 0, -1, -1.
+    ''' Image1 is set on every appointment, but firstAppointment flips to False after the first
+    ''' pass, so only the first appointment enumerated gets Image2 and Image3. With the two sample
+    ''' appointments after an uncheck, the first ends with 0, 1, 2 and the second with 0, -1, -1.
     ''' </summary>
     Private Sub chkAppImages_Checked(sender As Object, e As RoutedEventArgs) Handles chkAppImages.Checked
 
-        Dim clear As Boolean = True
+        Dim firstAppointment As Boolean = True
 
         'Add images to the appointments:
         For Each objAppointment In Me.dbiCalendarSL1.Appointments
@@ -127,12 +127,12 @@ Partial Public Class MainPage
             'Set Image 2 to Image Collection index 1
             'Set Image 3 to Image Collection index 2
             'Or, if using Icons (XAML style), set name to XAML file name ("Star")
-            If clear = True Then
+            If firstAppointment = True Then
                 ' The numbers are positions in dbiCalendarSL1.Images as filled by LoadImages: 0 is
                 ' Image1.Source, 1 is Image2.Source, 2 is Image3.Source.
                 objAppointment.Image2 = 1 'If SLIcons, just set Icon name.
                 objAppointment.Image3 = 2 'If SLIcons, just set Icon name.
-                clear = False
+                firstAppointment = False
             End If
 
         Next
