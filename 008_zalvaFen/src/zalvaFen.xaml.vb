@@ -3,7 +3,6 @@ Imports System.Windows.Controls
 
 Partial Public Class zalvaFen
 
-    Private _myValue As Date
     Private _myMinTime As Double
     Private _myMaxTime As Double
 
@@ -30,7 +29,6 @@ Partial Public Class zalvaFen
             ' The new value goes to both pickers: the date part to the DatePicker, and the full
             ' value to the TimePicker, which shows its time of day. A picker change here can raise
             ' its change event and re-enter setMyValue.
-            _myValue = value
             myTime.Value = value
             myDate.DisplayDate = value.Date
             myDate.SelectedDate = value.Date
@@ -40,8 +38,7 @@ Partial Public Class zalvaFen
 
     Public Property ucDate() As Date
         Get
-            Dim ret As Date = If(myDate.SelectedDate, myValue.Date)
-            Return ret
+            Return If(myDate.SelectedDate, myValue.Date)
         End Get
         Set(ByVal value As Date)
             myDate.DisplayDate = value
@@ -51,8 +48,7 @@ Partial Public Class zalvaFen
 
     Public Property ucTime() As Date
         Get
-            Dim ret As Date = If(myTime.Value, myValue)
-            Return ret
+            Return If(myTime.Value, myValue)
         End Get
         Set(ByVal value As Date)
             myTime.Value = value
