@@ -240,7 +240,7 @@ Public Class Form1
             'Create the key, if it's not already there (MSDN Says Write-through on open is sub-optimal...)
             regKey = My.Computer.Registry.LocalMachine.CreateSubKey("Software\Microsoft\.NETFramework\" & derivedPath & "\AssemblyFoldersEx\" & curInformation.ToolBoxTab)
             'Set the value to the current path of the DB75 Assemblies, so Visual Studio 2005 will recognize our dlls...
-            regKey.SetValue("", (Application.StartupPath.ToString & "\"))
+            regKey.SetValue("", (Application.StartupPath & "\"))
             regKey.Close()
 
             'Also need to add the 'base' assemblies here too
@@ -294,7 +294,7 @@ Public Class Form1
             'Create the key, if it's not already there (MSDN Says Write-through on open is sub-optimal...)
             regKey = My.Computer.Registry.LocalMachine.CreateSubKey("Software\Microsoft\.NETFramework\" & derivedPath & "\AssemblyFoldersEx\" & curInformation.ToolBoxTab)
             'Set the value to the current path of the DB75 Assemblies, so Visual Studio 2008 will recognize our dlls...
-            regKey.SetValue("", (Application.StartupPath.ToString & "\"))
+            regKey.SetValue("", (Application.StartupPath & "\"))
             regKey.Close()
 
             'Also need to add the 'base' assemblies here too
@@ -353,7 +353,7 @@ Public Class Form1
             'Create the key, if it's not already there (MSDN Says Write-through on open is sub-optimal...)
             regKey = My.Computer.Registry.LocalMachine.CreateSubKey("Software\Microsoft\.NETFramework\" & derivedPath & "\AssemblyFoldersEx\" & curInformation.ToolBoxTab)
             'Set the value to the current path of the DB75 Assemblies, so Visual Studio 2010 will recognize our dlls...
-            regKey.SetValue("", (Application.StartupPath.ToString & "\"))
+            regKey.SetValue("", (Application.StartupPath & "\"))
             regKey.Close()
 
             'Also need to add the 'base' assemblies here too
@@ -408,7 +408,7 @@ Public Class Form1
             'Create the key, if it's not already there (MSDN Says Write-through on open is sub-optimal...)
             regKey = My.Computer.Registry.LocalMachine.CreateSubKey("Software\Microsoft\.NETFramework\" & derivedPath & "\AssemblyFoldersEx\" & curInformation.ToolBoxTab)
             'Set the value to the current path of the DB75 Assemblies, so Visual Studio 2012 will recognize our dlls...
-            regKey.SetValue("", (Application.StartupPath.ToString & "\"))
+            regKey.SetValue("", (Application.StartupPath & "\"))
             regKey.Close()
 
             'Also need to add the 'base' assemblies here too
@@ -433,13 +433,13 @@ Public Class Form1
     Private Sub RegisterHelp()
         'OK, we need to actually register our help to be able to automatically show with F1
         'We can assume that they may be on a 64bit machine here - so the ".." is important
-        Dim Err As Object
+        Dim processId As Integer
         'Register
-        Err = Shell(Application.StartupPath & "\..\Help 2.0\H2Reg.exe -Q -U " & Chr(34) & "cmdfile=H2Reg_ZALVEVIK_HELP.ini" & Chr(34), AppWinStyle.Hide, True, 15000)
+        processId = Shell(Application.StartupPath & "\..\Help 2.0\H2Reg.exe -Q -U " & Chr(34) & "cmdfile=H2Reg_ZALVEVIK_HELP.ini" & Chr(34), AppWinStyle.Hide, True, 15000)
         ' Shell hides the window and waits up to 15000 ms, so this -R pass starts only after the
         ' -U pass has exited or its wait has run out. With Wait set, Shell returns 0 if the
         ' program exited in time and its process ID if it is still running.
-        Err = Shell(Application.StartupPath & "\..\Help 2.0\H2Reg.exe -Q -R " & Chr(34) & "cmdfile=H2Reg_ZALVEVIK_HELP.ini" & Chr(34), AppWinStyle.Hide, True, 15000)
+        processId = Shell(Application.StartupPath & "\..\Help 2.0\H2Reg.exe -Q -R " & Chr(34) & "cmdfile=H2Reg_ZALVEVIK_HELP.ini" & Chr(34), AppWinStyle.Hide, True, 15000)
         'Hopefully that took.
     End Sub
 
