@@ -19,7 +19,6 @@ Partial Public Class MainPage
     ''' Nothing.
     ''' </summary>
     Dim WithEvents myCalendarDB As dbiCalendarSLDB.dbiCalendarSLDB
-    Dim appointmentUnderMouse As dbiAppointmentItem = Nothing
 
     ''' <summary>
     ''' Passed to the VideoConferenceDetail constructor: editAppointment when an existing
