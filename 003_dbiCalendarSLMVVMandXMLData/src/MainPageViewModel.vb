@@ -150,7 +150,7 @@ Public Class MainPageViewModel
     ''' PropertyChanged with the matching wrapper name. A property left out of this chain still
     ''' stores its value but raises no PropertyChanged.
     ''' </summary>
-    Private Sub dbiCalendarPropertyChanged(ByVal d As DependencyObject, _
+    Private Shared Sub dbiCalendarPropertyChanged(ByVal d As DependencyObject, _
                                     ByVal e As System.Windows.DependencyPropertyChangedEventArgs)
         Dim calendarModel As MainPageViewModel = CType(d, MainPageViewModel)
         If e.Property Is vmAppointmentsProperty Then
